@@ -229,10 +229,9 @@ namespace Calbefen.Library.Rds
                             foreach (var s2 in dataSplit2)
                             {
                                 var eqIndex = s2.IndexOf('=');
-                                // Keeps everything before the '=' except its last character, so
-                                // "Name" from "Name=x" comes back as "Nam". A part with no '='
+                                // Keeps everything before the '='. A part with no '='
                                 // makes the length negative and throws.
-                                var keyName = s2.Substring(0, eqIndex - 1);
+                                var keyName = s2.Substring(0, eqIndex);
                                 var value = s2.Substring(eqIndex + 1);
 
                                 response.AddPayload(index.ToString(), keyName, value);
