@@ -81,7 +81,7 @@ Public Module Legacy
                 ageText = "Paid"
             Else
                 Dim intDays As Integer
-                intDays = IntInvoiceAge(dteInvoiceDate)
+                intDays = IntInvoiceAge(dteInvoiceDate) \ 30
                 If intDays < 0 Then
                     ageText = "Less than Current"
                 ElseIf intDays = 0 Then

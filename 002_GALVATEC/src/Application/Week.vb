@@ -23,12 +23,12 @@ Public Class Week
 
     Public Function GetFirstDayOfWeek() As Date
         ' DayOfWeek counts Sunday as 0, so a Wednesday (3) steps back 2 days to Monday, keeping
-        ' the time of day.
-        Return mGivenDate.Subtract(New TimeSpan((mGivenDate.DayOfWeek - 1) * TimeSpan.TicksPerDay))
+        ' the time of day; a Sunday steps back 6.
+        Return mGivenDate.Subtract(New TimeSpan(((mGivenDate.DayOfWeek + 6) Mod 7) * TimeSpan.TicksPerDay))
     End Function
 
     Public Function GetLastDayOfWeek() As Date
-        Return mGivenDate.Add(New TimeSpan((7 - mGivenDate.DayOfWeek) * TimeSpan.TicksPerDay))
+        Return mGivenDate.Add(New TimeSpan(((7 - mGivenDate.DayOfWeek) Mod 7) * TimeSpan.TicksPerDay))
     End Function
 End Class
 End Namespace

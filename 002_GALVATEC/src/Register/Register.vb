@@ -98,6 +98,13 @@ Namespace Register
 
         End Function
 
+        Private Sub New()
+        End Sub
+
+        Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+            Fetch(dr)
+        End Sub
+
         Private Sub Fetch(ByVal dr As Csla.Data.SafeDataReader)
 
             mDateRegister = dr.GetSmartDate("ListDate")

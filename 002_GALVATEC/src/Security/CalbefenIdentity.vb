@@ -62,7 +62,7 @@ Public Class CalbefenIdentity
         If (criteria.Username = "") Then Throw New Exception("Employee code is required")
 
 
-        Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+        Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
             ctx.Open()
             Using cm As SqlCommand = ctx.CreateCommand
                 ' do authentication logic and determine if valid here

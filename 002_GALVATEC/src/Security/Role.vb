@@ -77,7 +77,7 @@ Public Class Role
             Return
         End If
 
-        Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+        Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
             Using cm As SqlCommand = ctx.CreateCommand
 
             End Using
@@ -90,7 +90,7 @@ Public Class Role
             Return
         End If
 
-        Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+        Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
             Using cm As SqlCommand = ctx.CreateCommand
 
             End Using
@@ -107,7 +107,7 @@ Public Class Role
             Return
         End If
 
-        Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+        Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
             Using cm As SqlCommand = ctx.CreateCommand
 
             End Using

@@ -456,7 +456,7 @@ Namespace Timesheet
             'Load Timesheet properties
 
             Dim cr As Criteria = criteria
-            Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+            Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
                 ctx.Open()
 
                 Using cmd As New SqlCommand
@@ -503,7 +503,7 @@ Namespace Timesheet
 
         Protected Overrides Sub DataPortal_Insert()
             'Insert new record into the database
-            Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+            Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
                 ctx.Open()
                 Using cmd As New SqlCommand
                     cmd.Connection = ctx
@@ -520,7 +520,7 @@ Namespace Timesheet
         Protected Overrides Sub DataPortal_Update()
             'Update the database with changes made to the Timesheet
             If IsDirty Then
-                Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+                Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
                     ctx.Open()
                     Using cmd As New SqlCommand
                         cmd.Connection = ctx
@@ -543,7 +543,7 @@ Namespace Timesheet
 
         ' method used for delete
         Private Sub DataPortal_Delete(ByVal criteria As Criteria)
-            Using ctx As SqlConnection = New SqlConnection(Configuration.ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
+            Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
                 ctx.Open()
                 Using cmd As New SqlCommand
                     cmd.Connection = ctx
