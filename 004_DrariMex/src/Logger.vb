@@ -12,9 +12,10 @@ Friend NotInheritable Class Logger
       Shared Sub New()
             ' The parent of the system directory, e.g. C:\Windows\System32 gives C:\Windows, so
             ' the log goes to C:\Windows\Temp\LWSetup.log.
-            Dim parent As DirectoryInfo = Directory.GetParent(Environment.SystemDirectory)
+            ' Mono on Linux has no system directory: there the log goes to the system's temp folder.
             Dim fileName As String = "LWSetup.log"
-            Dim temp As String = System.IO.Path.Combine(parent.FullName, "Temp")
+            Dim temp As String = System.IO.Path.GetTempPath()
+            If Environment.SystemDirectory <> "" Then temp = System.IO.Path.Combine(Directory.GetParent(Environment.SystemDirectory).FullName, "Temp")
             If Not (System.IO.Directory.Exists(temp)) Then System.IO.Directory.CreateDirectory(temp)
 
             _logFileFullName = System.IO.Path.Combine(temp, fileName)

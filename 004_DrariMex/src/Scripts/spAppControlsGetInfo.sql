@@ -1,0 +1,8 @@
+IF EXISTS (SELECT * FROM sysobjects WHERE name = 'spAppControlsGetInfo') DROP PROCEDURE dbo.spAppControlsGetInfo
+GO
+CREATE PROCEDURE dbo.spAppControlsGetInfo
+AS
+SELECT TOP 1 AllowDisbursements, CBCodeLimitWorkType, JobsLimitedToAssigned, HideTSAmounts, SortJobsByStreet,
+ BriefTimesheet, HideTimesheetLW, ExtendedTSFields, ChargeRounding, ChargeRateRounding
+FROM dbo.zstblSetup
+GO

@@ -1,0 +1,6 @@
+IF EXISTS (SELECT * FROM sysobjects WHERE name = 'spLkUpCBCode') DROP PROCEDURE dbo.spLkUpCBCode
+GO
+CREATE PROCEDURE dbo.spLkUpCBCode
+AS
+SELECT CBCode, CBDesc FROM dbo.tlkpCBCodes ORDER BY CBCode
+GO
