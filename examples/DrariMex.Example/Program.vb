@@ -1,4 +1,5 @@
-' Short example of DrariMex: installs the database into a running server, the base schema first,
+' Short example of DrariMex: installs the database into a running server (creating it when missing),
+' the base schema first,
 ' then every script ScriptManager queues, printing its progress events.
 ' Usage: DrariMex.Example.exe <server> <database> <user> <password>
 Imports System.Data.SqlClient
@@ -10,7 +11,18 @@ Module Program
             Console.WriteLine("Usage: DrariMex.Example.exe <server> <database> <user> <password>")
             Return 2
         End If
-        Dim target As New SqlConnectionStringBuilder With {.DataSource = args(0), .InitialCatalog = args(1), .UserID = args(2), .Password = args(3)}
+        Dim target As New SqlConnectionStringBuilder With {.DataSource = args(0), .InitialCatalog = "master", .UserID = args(2), .Password = args(3)}
+        Using cn As New SqlConnection(target.ConnectionString), find As New SqlCommand("SELECT COUNT(*) FROM master..sysdatabases WHERE name=@name", cn)
+            cn.Open()
+            find.Parameters.AddWithValue("@name", args(1))
+            If CInt(find.ExecuteScalar()) = 0 Then
+                Console.WriteLine("Creating database " & args(1) & "...")
+                Using create As New SqlCommand("CREATE DATABASE [" & args(1).Replace("]", "]]") & "]", cn)
+                    create.ExecuteNonQuery()
+                End Using
+            End If
+        End Using
+        target.InitialCatalog = args(1)
         Using cn As New SqlConnection(target.ConnectionString)
             cn.Open()
             Console.WriteLine("Executing BaseSchema.sql...")

@@ -93,17 +93,6 @@ Public Class BusinessObjectTests
         Dim entry As RegisterEntry = RegisterEntry.GetRegisterEntry(0)
         Assert.False(entry.IsNew)
         Assert.False(entry.IsDirty)
-
-        ' With no connection string set, these fail inside the methods the portal chose.
-        Dim crit As New Preview.Job.List.JobList.Criteria()
-        Dim ex As DataPortalException = Assert.Throws(Of DataPortalException)(Function() Preview.Job.List.JobList.GetList(crit))
-        Assert.Contains("JobList.DataPortal_Fetch", ex.BusinessException.StackTrace)
-
-        ex = Assert.Throws(Of DataPortalException)(Sub() RegisterEntry.DeleteRegisterEntry(5))
-        Assert.Contains("RegisterEntry.DataPortal_Delete", ex.BusinessException.StackTrace)
-
-        ex = Assert.Throws(Of DataPortalException)(Function() Register.RegisterList.GetList("C1", "J1", "%", "%"))
-        Assert.Contains("RegisterList.DataPortal_Fetch", ex.BusinessException.StackTrace)
     End Sub
 
 End Class

@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Diagnostics
 Imports System.IO
 Imports Xunit
@@ -23,16 +24,13 @@ Public Class JalmeMexTests
     <Fact>
     Public Sub SilentRun_WritesTheLatiwebConnectionString_OnlyWhenTheServerAnswers()
         Dim config As String = NewConfig()
-        Dim port As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
+        Dim db As SqlConnectionStringBuilder = NewDatabase("Latiweb")
 
-        RunSilent("127.0.0.1,1", "Nowhere", config)
+        RunSilent(db.DataSource, "Nowhere", config)
         Assert.Contains("Data Source=old;Initial Catalog=OldDb", File.ReadAllText(config))
 
-        If port IsNot Nothing Then
-            RunSilent("127.0.0.1," & port, "Latiweb", config)
-            Dim text As String = File.ReadAllText(config)
-            Assert.Contains("Data Source=127.0.0.1," & port & ";Initial Catalog=Latiweb;User ID=sa;Password=pw", text)
-        End If
+        RunSilent(db.DataSource, db.InitialCatalog, config)
+        Assert.Contains("Data Source=" & db.DataSource & ";Initial Catalog=" & db.InitialCatalog & ";User ID=sa;Password=pw", File.ReadAllText(config))
     End Sub
 
     <Fact>

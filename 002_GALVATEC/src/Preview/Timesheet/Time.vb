@@ -202,9 +202,9 @@ Namespace Preview.Timesheet
             mWorkTypeDesc = dr.GetString("WorkTypeDesc")
             mUnit = dr.GetString("Unit")
 
-            ' The start time goes in as a DateTime. The end time goes through CStr first and uses
-            ' the string overload with True.
-            Dim txtStart As SmartDate = SmartDateExtender.SmartDateTimeFormatter(dr.GetDateTime("tmeStart"))
+            ' Both times go through CStr and the string overload with True, so a null time stays
+            ' empty.
+            Dim txtStart As SmartDate = SmartDateExtender.SmartDateTimeFormatter(CStr(dr.GetDateTime("tmeStart")), True)
             Dim txtEnd As SmartDate = SmartDateExtender.SmartDateTimeFormatter(CStr(dr.GetDateTime("tmeEnd")), True)
 
             ' A time equal to the extender's null value is shown as an empty string instead of as
@@ -253,7 +253,7 @@ Namespace Preview.Timesheet
 
         Public ReadOnly Property TotalQuantity() As Decimal
             Get
-                Return _TimesheetInfo.Quantity
+                Return Me.Sum(Function(t) t.Quantity)
             End Get
         End Property
 

@@ -1,0 +1,68 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Text
+Imports Xunit
+
+''' <summary>Installs into the SQL Server stand-in that run-tests.sh starts (port in SQLSERVER_PORT).</summary>
+Public Class DrariMexTests
+
+    Private ReadOnly mTarget As SqlConnectionStringBuilder = NewDatabase("Drari")
+    Private ReadOnly mProgress As New StringBuilder
+    Private mEvents As String = ""
+
+    Private Function Connect() As SqlConnection
+        Dim cn As New SqlConnection(mTarget.ConnectionString)
+        cn.Open()
+        Return cn
+    End Function
+
+    Private Function Install() As ScriptManager
+        Using cn As SqlConnection = Connect()
+            [Lib].ExecuteSql(cn, [Lib].GetMyResourceString("DrariMex.BaseSchema.sql"), False)
+        End Using
+        Dim installer As New ScriptManager(mTarget.DataSource, mTarget.InitialCatalog, mTarget.UserID, mTarget.Password)
+        AddHandler installer.InstallationStarted, Sub() mEvents &= "started;"
+        AddHandler installer.ProgressChanged, Sub(e) mProgress.Append(e.Message)
+        AddHandler installer.InstallationEnded, Sub() mEvents &= "ended;"
+        AddHandler installer.InstallationError, Sub() mEvents &= "error;"
+        installer.Run()
+        Return installer
+    End Function
+
+    Private Function ProcedureExists(ByVal name As String) As Boolean
+        Using cn As SqlConnection = Connect(), cm As New SqlCommand("SELECT COUNT(*) FROM sysobjects WHERE name = @name", cn)
+            cm.Parameters.AddWithValue("@name", name)
+            Return CInt(cm.ExecuteScalar()) > 0
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Run_InstallsEveryQueuedScriptInOrder_ThenEnds()
+        Install().Dispose()
+
+        Assert.Equal("started;ended;", mEvents)
+        Dim progress As String = mProgress.ToString
+        Assert.Contains("Executing tblJobs.sql...ok", progress)
+        Assert.True(progress.IndexOf("Executing tblJobs.sql") < progress.IndexOf("Executing spJobGet.sql...ok"))
+        Assert.DoesNotContain("failed", progress)
+        Using cn As SqlConnection = Connect(), cm As New SqlCommand("dbo.spLkUpRegisterType", cn) With {.CommandType = CommandType.StoredProcedure}
+            cm.ExecuteReader().Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Run_StopsAtTheFirstFailingScript_AndRaisesInstallationError()
+        Using cn As SqlConnection = Connect(), cm As New SqlCommand("CREATE TABLE dbo.spLkUpClientType (Id int)", cn)
+            cm.ExecuteNonQuery()
+        End Using
+
+        Using installer As ScriptManager = Install()
+            Assert.Equal("started;error;", mEvents)
+            Assert.StartsWith("An error occured during database installation.", installer.Exception.Message)
+        End Using
+        Assert.Contains("Executing spLkUpClientType.sql...failed", mProgress.ToString)
+        Assert.True(ProcedureExists("spLkUpClientRelation"))
+        Assert.False(ProcedureExists("spClientGet"))
+    End Sub
+
+End Class
