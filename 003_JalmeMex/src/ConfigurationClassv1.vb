@@ -17,7 +17,6 @@ Public Class ConfigurationClassv1
     Dim _switchColl As New SwitchCollection
     Dim _protectionProvider As String = "RSAProtectedConfigurationProvider"
     Dim _msg As Text.StringBuilder
-    Dim _saved As Boolean = False
 
     ''' <summary>
     ''' Unknown switches are ignored. The order of /app, /exchurl and /db sets the order in which
@@ -364,11 +363,9 @@ Public Class ConfigurationClassv1
     End Sub
 
     Private Sub SaveSection(ByVal section As String)
-        ' Save writes every modified section of _config, so the first call saves the whole file.
-        ' Mono drops a section that an earlier Save already wrote, so later calls do not save again.
-        If _saved Then Return
-        _config.Save()
-        _saved = True
+        ' Save writes every section of _config, so each call saves the whole file. Full mode, since
+        ' Mono's default mode drops the sections that were read but not changed.
+        _config.Save(ConfigurationSaveMode.Full)
         ConfigurationManager.RefreshSection(section)
     End Sub
 

@@ -30,7 +30,9 @@ Public Class JalmeMexTests
         Assert.Contains("Data Source=old;Initial Catalog=OldDb", File.ReadAllText(config))
 
         RunSilent(db.DataSource, db.InitialCatalog, config)
-        Assert.Contains("Data Source=" & db.DataSource & ";Initial Catalog=" & db.InitialCatalog & ";User ID=sa;Password=pw", File.ReadAllText(config))
+        Dim text As String = File.ReadAllText(config)
+        Assert.Contains("Data Source=" & db.DataSource & ";Initial Catalog=" & db.InitialCatalog & ";User ID=sa;Password=pw", text)
+        Assert.Contains("<add key=""Theme"" value=""Blue"" />", text)
     End Sub
 
     <Fact>
@@ -40,7 +42,9 @@ Public Class JalmeMexTests
 
         Assert.Contains("Theme = Green sucessfully modified", result)
         Assert.Contains("Missing doesn't exist in appSettings section", result)
-        Assert.Contains("<add key=""Theme"" value=""Green"" />", File.ReadAllText(config))
+        Dim text As String = File.ReadAllText(config)
+        Assert.Contains("<add key=""Theme"" value=""Green"" />", text)
+        Assert.Contains("Data Source=old;Initial Catalog=OldDb", text)
     End Sub
 
 End Class
