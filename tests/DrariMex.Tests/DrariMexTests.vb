@@ -59,6 +59,13 @@ Public Class DrariMexTests
         Using installer As ScriptManager = Install()
             Assert.Equal("started;error;", mEvents)
             Assert.StartsWith("An error occured during database installation.", installer.Exception.Message)
+            ' The message names the setup log, which tells which script failed and why.
+            Dim logPath As String = installer.Exception.Message.Substring(installer.Exception.Message.IndexOf("Technical details: ") + 19)
+            Using log As New StreamReader(New FileStream(logPath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                Dim text As String = log.ReadToEnd()
+                Assert.Contains("Executing spLkUpClientType.sql...failed", text)
+                Assert.Contains("Message: ", text)
+            End Using
         End Using
         Assert.Contains("Executing spLkUpClientType.sql...failed", mProgress.ToString)
         Assert.True(ProcedureExists("spLkUpClientRelation"))
