@@ -167,7 +167,7 @@ Public Class CSLAListConverter
     End Sub
     Private Sub AddToList(ByVal list As List(Of Dictionary(Of String, Object)), ByVal items As Object())
         Dim row = New Dictionary(Of String, Object)()
-        For Each item In items
+        For Each item As Object In items
         Next
     End Sub
 

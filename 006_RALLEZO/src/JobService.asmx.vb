@@ -133,9 +133,8 @@ Public Class Job
         If resp.IsNotAuthenticated Then Exit Sub
         resp.RegisterConverter(New JobTsConverter)
 
-        ' Which timesheet entries are listed also depends on the application's BriefTimesheet
-        ' setting.
-        Dim obj As JobTsList = JobTsList.GetList(New JobTsList.Criteria(jobNumber, CurrentApplication.ApplicationInfo.BriefTimesheet))
+        ' The application's HideTSAmounts setting masks the rates and amounts of the lines.
+        Dim obj As JobTsList = JobTsList.GetList(New JobTsList.Criteria(jobNumber, CurrentApplication.ApplicationInfo.HideTSAmounts))
         Dim sortedList As New SortedBindingList(Of JobTsInfo)(obj)
 
         Dim iPageSize As Integer = Context.Request("limit")

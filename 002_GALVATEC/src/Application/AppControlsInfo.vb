@@ -42,6 +42,10 @@ Public Class AppControlsInfo
     Private mSessionStart As Date
     Private mHideTimesheetLW As Boolean = False
     Private mExtendedTSFields As Boolean = False
+    Private mTsUpdateTaskActQty As Boolean = False
+    Private mTsDescSetToTaskDesc As Boolean = False
+    Private mTsDescSetToWTDesc As Boolean = False
+    Private mTaskRestrictTs As Boolean = False
 
     Public ReadOnly Property AllowDisbursements() As Boolean
         Get
@@ -202,6 +206,46 @@ Public Class AppControlsInfo
     End Property
 
     ''' <summary>
+    ''' A timesheet line updates the actual quantity of its task.
+    ''' </summary>
+    Public ReadOnly Property TsUpdateTaskActQty() As Boolean
+        Get
+            CanReadProperty(True)
+            Return mTsUpdateTaskActQty
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A timesheet line's description starts as its task's description.
+    ''' </summary>
+    Public ReadOnly Property TsDescSetToTaskDesc() As Boolean
+        Get
+            CanReadProperty(True)
+            Return mTsDescSetToTaskDesc
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A timesheet line's description starts as its work type's description.
+    ''' </summary>
+    Public ReadOnly Property TsDescSetToWTDesc() As Boolean
+        Get
+            CanReadProperty(True)
+            Return mTsDescSetToWTDesc
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Timesheet lines may only be booked to tasks assigned to the employee.
+    ''' </summary>
+    Public ReadOnly Property TaskRestrictTs() As Boolean
+        Get
+            CanReadProperty(True)
+            Return mTaskRestrictTs
+        End Get
+    End Property
+
+    ''' <summary>
     ''' CSLA uses this value for equality, so two instances fetched for the same employee code
     ''' compare equal.
     ''' </summary>
@@ -318,11 +362,15 @@ Public Class AppControlsInfo
                         ' booleans, so null columns never throw here.
                         mChargeRounding = dr.GetDecimal("ChargeRounding")
                         mChargeRateRounding = dr.GetDecimal("ChargeRateRounding")
-                        ' The two reads share one Try. If HideTimesheetLW cannot be read,
-                        ' ExtendedTSFields is skipped too, and both stay False.
+                        ' The reads share one Try. If HideTimesheetLW cannot be read, the
+                        ' ones after it are skipped too, and all stay False.
                         Try
                             mHideTimesheetLW = dr.GetBoolean("HideTimesheetLW")
                             mExtendedTSFields = dr.GetBoolean("ExtendedTSFields")
+                            mTsUpdateTaskActQty = dr.GetBoolean("TsUpdateTaskActQty")
+                            mTsDescSetToTaskDesc = dr.GetBoolean("TsDescSetToTaskDesc")
+                            mTsDescSetToWTDesc = dr.GetBoolean("TsDescSetToWTDesc")
+                            mTaskRestrictTs = dr.GetBoolean("TaskRestrictTs")
                         Catch ex As Exception
                             ' Do nothing
                         End Try

@@ -9,5 +9,6 @@ CREATE TABLE dbo.zstblSetup (
  IsExchange bit NULL, bolSchedSendEmailImmed bit NULL, intSchedEmailImmedProcessEvryMins int NULL,
  AllowDisbursements bit NULL, CBCodeLimitWorkType bit NULL, JobsLimitedToAssigned bit NULL,
  HideTSAmounts bit NULL, SortJobsByStreet bit NULL, BriefTimesheet bit NULL, HideTimesheetLW bit NULL,
- ExtendedTSFields bit NULL, ChargeRounding money NULL, ChargeRateRounding money NULL)
+ ExtendedTSFields bit NULL, ChargeRounding money NULL, ChargeRateRounding money NULL,
+ TsUpdateTaskActQty bit NULL, TsDescSetToTaskDesc bit NULL, TsDescSetToWTDesc bit NULL, TaskRestrictTs bit NULL)
 GO

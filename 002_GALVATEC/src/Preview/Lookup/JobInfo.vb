@@ -62,6 +62,8 @@ Public Class JobInfo
         Private mQuoteTaxType As String
         Private mChargeOverrideType As String
         Private mOverrideSchedule As String
+        Private mUseCBCode As Boolean
+        Private mDefaultWorktType As String
 
         Public ReadOnly Property JobNumber() As String
             Get
@@ -447,6 +449,26 @@ Public Class JobInfo
             End Get
         End Property
 
+        ''' <summary>
+        ''' Whether timesheet lines of this job carry a charge code.
+        ''' </summary>
+        Public ReadOnly Property UseCBCode() As Boolean
+            Get
+                CanReadProperty(True)
+                Return mUseCBCode
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The work type a new timesheet line of this job starts with.
+        ''' </summary>
+        Public ReadOnly Property DefaultWorktType() As String
+            Get
+                CanReadProperty(True)
+                Return mDefaultWorktType
+            End Get
+        End Property
+
 
         ''' <summary>
         ''' CSLA bases Equals and GetHashCode on the job number, so two rows with the same number
@@ -654,6 +676,8 @@ Public Class JobInfo
             mChargeOverrideType = dr.GetString("ChargeOverrideType")
             ' The column is OverridesSchedule while the property is OverrideSchedule.
             mOverrideSchedule = dr.GetString("OverridesSchedule")
+            mUseCBCode = dr.GetBoolean("UseCBCode")
+            mDefaultWorktType = dr.GetString("DefaultWorkType")
         End Sub
 
 #End Region
