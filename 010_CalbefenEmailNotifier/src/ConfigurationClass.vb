@@ -213,7 +213,11 @@ Public Class ConfigurationClassv1
             serverAndDatabaseSplit = serverAndDBName.Split(splitchar)
             svrName = serverAndDatabaseSplit(0)
             dBName = ""
-            If serverAndDatabaseSplit.Length > 1 Then
+            If serverAndDatabaseSplit.Length > 2 Then
+                ' A server with a port: "srv,1433,Db" gives server "srv,1433" and database "Db".
+                svrName &= "," & serverAndDatabaseSplit(1)
+                dBName = serverAndDatabaseSplit(2)
+            ElseIf serverAndDatabaseSplit.Length > 1 Then
                 dBName = serverAndDatabaseSplit(1)
             End If
 

@@ -61,13 +61,13 @@ Public Class MainForm
 
 #Region " Configuration "
     Private Sub SetSchedTimerInterval()
-        If curSchedInterval / 60000 <> nSetup.SchedNotifyInterval Then
-            Dim newInterval As Integer
-            If nSetup.SchedNotifyInterval > 0 Then
-                newInterval = nSetup.SchedNotifyInterval * 60000
-            Else
-                newInterval = 300000
-            End If
+        Dim newInterval As Integer
+        If nSetup.SchedNotifyInterval > 0 Then
+            newInterval = nSetup.SchedNotifyInterval * 60000
+        Else
+            newInterval = 300000
+        End If
+        If curSchedInterval <> newInterval Then
             curSchedInterval = newInterval
             SchedTimer.Stop()
             SchedTimer.Interval = newInterval
@@ -87,7 +87,8 @@ Public Class MainForm
     Private Sub WriteLogFile()
         Dim objFileInfo As FileInfo
         Dim logFile As String = Environment.GetEnvironmentVariable("TEMP", EnvironmentVariableTarget.User) & "\LatiEmailNotify.log"
-        If Not Directory.Exists(Environment.GetEnvironmentVariable("TEMP", EnvironmentVariableTarget.User)) Then
+        ' Mono has no user-level variables: the log is then \LatiEmailNotify.log (/LatiEmailNotify.log with MONO_IOMAP=all).
+        If Environment.GetEnvironmentVariable("TEMP", EnvironmentVariableTarget.User) IsNot Nothing AndAlso Not Directory.Exists(Environment.GetEnvironmentVariable("TEMP", EnvironmentVariableTarget.User)) Then
             Directory.CreateDirectory(Environment.GetEnvironmentVariable("TEMP", EnvironmentVariableTarget.User))
         End If
         Dim isAppend As Boolean = False
@@ -937,9 +938,9 @@ Public Class MainForm
                     Next
 
                     emailDetails &= "</tbody></table></html>" & vbCrLf
-                    sentEmail = checkAndSend(CStr(dtinf.Rows(intCount).Item("EmpNotify")), emailDetails, "Notify")
-
-                    If sentEmail = True Then
+                    ' True once any employee of the list was sent to, not only the last one.
+                    If checkAndSend(CStr(dtinf.Rows(intCount).Item("EmpNotify")), emailDetails, "Notify") Then
+                        sentEmail = True
                         Me.dtNewRowNotified = dtNotified.NewRow
                         dtNewRowNotified.Item("EmpNotified") = dtinf.Rows(intCount).Item(0).ToString
                         dtNotified.Rows.Add(dtNewRowNotified)
