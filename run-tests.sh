@@ -12,7 +12,7 @@ if ! dotnet build Suite.sln -nologo -v q -clp:ErrorsOnly; then
 fi
 
 work=$(mktemp -d)
-trap 'kill $(jobs -p) 2>/dev/null; rm -rf "$work"' EXIT
+trap 'kill $(jobs -p) 2>/dev/null; pkill -f "$root/stubs/Exchange/bin" 2>/dev/null; rm -rf "$work"' EXIT
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :97 -screen 0 1024x768x24 >/dev/null 2>&1 &
   export DISPLAY=:97

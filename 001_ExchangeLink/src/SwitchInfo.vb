@@ -63,6 +63,13 @@ Public Class SwitchInfo
         End Set
     End Property
 
+    ''' <summary>
+    ''' A required switch that feeds no config field (FENRATIX's switches).
+    ''' </summary>
+    Public Sub New(ByVal SwitchName As String, ByVal isExist As Boolean, ByVal switchValue As String)
+        Me.New(SwitchName, isExist, switchValue, False, 0)
+    End Sub
+
     Public Sub New(ByVal SwitchName As String, ByVal isExist As Boolean, ByVal switchValue As String, ByVal isOptional As Boolean, ByVal cfg As ConfigFieldType)
         mSwitchName = SwitchName
         mIsExist = isExist

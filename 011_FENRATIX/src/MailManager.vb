@@ -368,8 +368,8 @@ Public NotInheritable Class MailManager
                 ' For duplicate keys, the first occurrence is kept. EmpCode is set so that
                 ' ToWorkItem can copy it into the work item.
                 For i = 0 To _id.Length - 1
+                    _id(i).EmpCode = empcode
                     If Not mExchgIdList(empcode).ContainsKey(_id(i).ToCombineKey) Then
-                        _id(i).EmpCode = empcode
                         mExchgIdList(empcode).Add(_id(i).ToCombineKey, _id(i))
                     End If
                 Next
@@ -443,8 +443,8 @@ Public NotInheritable Class MailManager
                 End If
 
                 For i = 0 To _id.Length - 1
+                    _id(i).EmpCode = empCode
                     If Not mExchgIdList(empCode).ContainsKey(_id(i).ToCombineKey) Then
-                        _id(i).EmpCode = empCode
                         mExchgIdList(empCode).Add(_id(i).ToCombineKey, _id(i))
                     End If
                 Next

@@ -206,6 +206,7 @@ Public NotInheritable Class MailboxManager
 
         Try
             eac = factory.GetUserMailbox(user)
+            bSuccess = eac IsNot Nothing
 
             If eac IsNot Nothing AndAlso String.IsNullOrEmpty(eac.EmailAddress) = False Then
                 ' An address reported by Exchange that differs from the database address is
@@ -258,7 +259,7 @@ Public NotInheritable Class MailboxManager
         uMailbox.ExchangePassword = pwd
         ' Folders are looked up only for a resolved mailbox, so SearchFolderList stays Nothing on
         ' entries without one.
-        If eac IsNot Nothing Then uMailbox.GetSearchFolder(folders, SearchFolderType.NotificationFolder)
+        If eac IsNot Nothing Then uMailbox.GetSearchFolder(folders, EWS.SearchFolderType.NotificationFolder)
 
         ' The add and the creation of a new key happen under the lock on the dictionary itself.
         SyncLock mMailboxes

@@ -41,7 +41,7 @@ Public Class frmConfig
         Config.Save()
         ' Without this refresh, later reads through ConfigurationManager would still return the
         ' cached connection string instead of the one just saved.
-        ConfigurationManager.RefreshSection("connectionStrings")
+        ExchangeConfig.RefreshConnectionStrings()
     End Sub
     
     Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -226,6 +226,7 @@ Public Class frmMain
             ' The form Tag marks that pulling has started. Stopping does not reset it, which keeps
             ' re-read blocked between pulls.
             Me.Tag = True
+            PullTimer.Interval = ExchangeConfig.Instance.SubscriberIdleTime * 60000
             PullTimer.Start()
             SetProgressText("Pulling started.")
         ElseIf bTagValue = bValue Then
