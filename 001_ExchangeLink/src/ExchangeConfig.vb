@@ -188,7 +188,7 @@ Public Class ExchangeConfig
 
             Dim uri As New Uri(mEwsUrl)
 
-            mEwsServer = uri.Host
+            mEwsServer = uri.Authority
 
             If String.Equals(mEwsServer, "YOUREXCHANGESERVERSITE", StringComparison.OrdinalIgnoreCase) Then
                 mEwsServer = ""
@@ -246,8 +246,8 @@ Public Class ExchangeConfig
             ewsFolderUrl = "http://"
         End If
 
-        ' The folder URI is rebuilt from the scheme, EwsServer, "/public/" and EwsFolder, so any
-        ' port or path in EwsUrl beyond the host is not stored.
+        ' The folder URI is rebuilt from the scheme, EwsServer (host and port), "/public/" and
+        ' EwsFolder, so any path in EwsUrl is not stored.
         ewsFolderUrl = ewsFolderUrl + mEwsServer + "/public/" + mEwsFolder
 
         config.ConnectionStrings.ConnectionStrings("LatiWeb").ConnectionString = cBldr.ConnectionString
@@ -259,9 +259,12 @@ Public Class ExchangeConfig
 
         config.Save()
         ' Without these refreshes, ConfigurationManager keeps serving the values it cached before
-        ' Save.
+        ' Save. Mono's RefreshSection leaves its cached configuration (field cfg) as it was, so
+        ' there the cache is dropped too and the next read opens the file again.
         ConfigurationManager.RefreshSection("connectionStrings")
         ConfigurationManager.RefreshSection("appSettings")
+        Dim configSystem As Object = GetType(ConfigurationManager).GetField("configSystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing)
+        If configSystem IsNot Nothing Then configSystem.GetType().GetField("cfg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(configSystem, Nothing)
     End Sub
 
     Public Shared Function IsFieldEmpty(ByVal strValue As String) As Boolean

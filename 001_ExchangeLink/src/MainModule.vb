@@ -127,7 +127,7 @@ Partial Module MainModule
             ' run with arguments never reaches the transfer in Main. Exit code 0 means the
             ' settings were saved, and 1 means a failure or a cancel.
             If requireUserInput Then
-                Application.EnableVisualStyles()
+                Windows.Forms.Application.EnableVisualStyles()
                 Dim cfgFrm As New frmConfig
 
                 If cfgFrm.ShowDialog() = DialogResult.OK Then

@@ -185,7 +185,7 @@ Partial Class frmConfig
         '
         'IsSSLCheckBox
         '
-        Me.IsSSLCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.bsDataSource, "IsSSL", True))
+        Me.IsSSLCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.bsDataSource, "IsSSL", True))
         Me.IsSSLCheckBox.Location = New System.Drawing.Point(254, 30)
         Me.IsSSLCheckBox.Name = "IsSSLCheckBox"
         Me.IsSSLCheckBox.Size = New System.Drawing.Size(111, 24)

@@ -5,7 +5,7 @@ Public Class frmConfig
     Private Sub frmConfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' set form title
-        Me.Text = Application.ProductName & " - Configuration Entry (" & Application.ProductVersion & ")"
+        Me.Text = Windows.Forms.Application.ProductName & " - Configuration Entry (" & Windows.Forms.Application.ProductVersion & ")"
 
         ' The controls edit this object through binding, so the checks below read the edited
         ' values from the object rather than from the text boxes.
