@@ -265,6 +265,10 @@ Public Class ExchangeConfig
         ConfigurationManager.RefreshSection("appSettings")
         Dim configSystem As Object = GetType(ConfigurationManager).GetField("configSystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing)
         If configSystem IsNot Nothing Then configSystem.GetType().GetField("cfg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(configSystem, Nothing)
+        ' Once an EWS call has loaded System.Web, its configuration system is the one in force, and it
+        ' keeps the opened exe configuration in WebConfigurationManager's cache; that is emptied too.
+        Dim webManager As Type = configSystem?.GetType().Assembly.GetType("System.Web.Configuration.WebConfigurationManager")
+        CType(webManager?.GetField("configurations", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing), Collections.IDictionary)?.Clear()
     End Sub
 
     Public Shared Function IsFieldEmpty(ByVal strValue As String) As Boolean

@@ -3,7 +3,8 @@ Imports System.Web.Security
 
 ''' <summary>
 ''' The membership provider web.config names for Membership.ValidateUser (Authorization.Login): it
-''' logs the employee in through CalbefenPrincipal.Login and keeps the principal in
+''' clears the session of the earlier user's state (their principal and the AppControlsInfo that
+''' CurrentApplication caches), logs the employee in through CalbefenPrincipal.Login and keeps the principal in
 ''' Session("CslaPrincipal"), where Global_asax.Application_AcquireRequestState restores it on each
 ''' request. A failed login leaves its reason (unknown employee code, wrong password, inactive
 ''' user) in Context.Items("LoginErrorMsg") and no principal in the session. Only validation is
@@ -14,7 +15,7 @@ Public Class CalbefenMembershipProvider
 
   Public Overrides Function ValidateUser(ByVal username As String, ByVal password As String) As Boolean
     Dim context As HttpContext = HttpContext.Current
-    context.Session.Remove("CslaPrincipal")
+    context.Session.Clear()
     Try
       If GALVATEC.Security.CalbefenPrincipal.Login(username, password) Then
         context.Session("CslaPrincipal") = Csla.ApplicationContext.User

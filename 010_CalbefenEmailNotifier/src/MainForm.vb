@@ -421,6 +421,9 @@ Public Class MainForm
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         updateIsReloaded("0")
+        ' Mono's NotifyIcon(components) is not added to components, so the form's Dispose leaves
+        ' the tray icon, and with it the program, running.
+        NotifyIcon1.Dispose()
         Me.Close()
     End Sub
 

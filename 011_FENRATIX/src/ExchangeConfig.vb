@@ -108,6 +108,11 @@ Public Class ExchangeConfig
         Dim sys As Object = If(field Is Nothing, Nothing, field.GetValue(Nothing))
         Dim cfg As FieldInfo = If(sys Is Nothing, Nothing, sys.GetType().GetField("cfg", BindingFlags.NonPublic Or BindingFlags.Instance))
         If cfg IsNot Nothing Then cfg.SetValue(sys, Nothing)
+        ' Once an EWS call has loaded System.Web, its configuration system is the one in force, and it
+        ' keeps the opened exe configuration in WebConfigurationManager's cache; that is emptied too.
+        Dim webManager As Type = If(sys Is Nothing, Nothing, sys.GetType().Assembly.GetType("System.Web.Configuration.WebConfigurationManager"))
+        Dim configurations As FieldInfo = If(webManager Is Nothing, Nothing, webManager.GetField("configurations", BindingFlags.NonPublic Or BindingFlags.Static))
+        If configurations IsNot Nothing Then CType(configurations.GetValue(Nothing), Collections.IDictionary).Clear()
     End Sub
 
     ''' <summary>

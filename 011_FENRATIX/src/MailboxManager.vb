@@ -141,8 +141,8 @@ Public NotInheritable Class MailboxManager
 
     ''' <summary>
     ''' Reads every employee row from spUserGetEEmail and adds any mailbox not already cached. The
-    ''' dictionary is not cleared first. The result is that of the last RetrieveMailBox call made,
-    ''' and it is True when no row needed retrieving.
+    ''' dictionary is not cleared first. The result is False when any mailbox retrieved here was
+    ''' not found, and True when every one was or no row needed retrieving.
     ''' </summary>
     Public Function Initialize() As Boolean
         Dim user, pwd, smtp, folders As String
@@ -178,7 +178,7 @@ Public NotInheritable Class MailboxManager
                         End If
 
                         If bDoRetrieve = True Then
-                            bSuccess = RetrieveMailBox(empcode, user, pwd, smtp, folders)
+                            bSuccess = RetrieveMailBox(empcode, user, pwd, smtp, folders) AndAlso bSuccess
                         End If
                     End While
                 End Using
@@ -233,6 +233,7 @@ Public NotInheritable Class MailboxManager
                 pwd = ec.Password
 
                 eac = factory.GetUserMailboxUsingEmailAddress(smtp)
+                bSuccess = eac IsNot Nothing
 
                 If eac IsNot Nothing AndAlso String.IsNullOrEmpty(eac.EmailAddress) = False Then
                     If eac.EmailAddress.ToLower <> smtp.ToLower Then

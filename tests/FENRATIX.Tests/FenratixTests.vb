@@ -10,9 +10,10 @@ Imports FENRATIX
 Imports Xunit
 
 ''' <summary>
-''' A fresh database on the SQL Server stand-in (BaseSchema.sql and three employees with mailboxes:
-''' ANNA and CARL in the Exchange stand-in, GHOST nowhere), the Exchange stand-in started on a free
-''' port with a store of their messages, and FENRATIX's Exchange settings pointing at it.
+''' A fresh database on the SQL Server stand-in (BaseSchema.sql and four employees with mailboxes:
+''' ANNA and CARL in the Exchange stand-in, GHOST nowhere, KATE there but with an old password
+''' stored), the Exchange stand-in started on a free port with a store of their messages, and
+''' FENRATIX's Exchange settings pointing at it.
 ''' </summary>
 Public Class ExchangeFixture
     Implements IDisposable
@@ -41,17 +42,17 @@ Public Class ExchangeFixture
         Using cn As New SqlConnection(Db.ConnectionString)
             cn.Open()
             DrariMex.Lib.ExecuteSql(cn, DrariMex.Lib.GetMyResourceString("DrariMex.BaseSchema.sql"), False)
-            For Each emp As String() In {New String() {"ANNA", "anna", "Inbox"}, New String() {"CARL", "carl", "Inbox"}, New String() {"GHOST", "ghost", "Inbox"}}
+            For Each emp As String() In {New String() {"ANNA", "anna", "-pw"}, New String() {"CARL", "carl", "-pw"}, New String() {"GHOST", "ghost", "-pw"}, New String() {"KATE", "kate", "-old"}}
                 Exec("INSERT INTO tblEmployeeExchange (EmpCode, ExchUserName, ExchPassword, ExchSmtp, NotifyFolder) VALUES (@p0, @p1, @p2, @p3, @p4)",
-                     emp(0), emp(1), emp(1) & "-pw", emp(1) & "@example.local", emp(2))
+                     emp(0), emp(1), emp(1) & emp(2), emp(1) & "@example.local", "Inbox")
             Next
         End Using
 
         Dim port As Integer = FreePort()
         Dim store As String = Path.Combine(Path.GetTempPath(), "fenratix-" & Guid.NewGuid.ToString("N") & ".xml")
         File.WriteAllText(store, "<Exchange xmlns=""http://schemas.microsoft.com/exchange/services/2006/types"">" &
-            Mailbox("anna", "Budget", "Lunch") & Mailbox("carl", "Site visit", "Invoice 17", "Holiday") & "</Exchange>")
-        mExchange = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}"" svc:svc-pw anna:anna-pw carl:carl-pw",
+            Mailbox("anna", "Budget", "Lunch") & Mailbox("carl", "Site visit", "Invoice 17", "Holiday") & Mailbox("kate", "Memo") & "</Exchange>")
+        mExchange = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}"" svc:svc-pw anna:anna-pw carl:carl-pw kate:kate-pw",
             Path.Combine(Root, "stubs/Exchange/bin/Debug/Exchange.exe"), port, store)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Do Until mExchange.StandardOutput.ReadLine().StartsWith("Exchange stand-in listening")
         Loop
@@ -252,6 +253,10 @@ Public Class FenratixTests
         Assert.Contains("ANNA: 2 new or changed item(s)", mProgress.Items.Cast(Of String)())
     End Sub
 
+    ''' <summary>
+    ''' GHOST's mailbox is not found, though KATE's after it is (through the service account, as
+    ''' her stored password is old): the check fails. Without GHOST it passes.
+    ''' </summary>
     <Fact>
     Public Sub Pull_MailboxNotFound_IsCountedInvalidAndPullsNothing()
         Dim mbm As MailboxManager = MailboxManager.GetInstance()
@@ -260,8 +265,17 @@ Public Class FenratixTests
         Assert.False(mbm.Initialize())
         mbm.DoCount()
         Assert.False(mbm.HasMailbox("GHOST"))
+        Assert.True(mbm.HasMailbox("KATE"))
         Assert.Equal(1, mbm.InvalidCount)
-        Assert.Equal(2, mbm.ValidCount)
+        Assert.Equal(3, mbm.ValidCount)
+
+        mFx.Exec("DELETE FROM tblEmployeeExchange WHERE EmpCode = @p0", "GHOST")
+        Try
+            mbm.RefreshContainer()
+            Assert.True(mbm.Initialize())
+        Finally
+            mFx.Exec("INSERT INTO tblEmployeeExchange (EmpCode, ExchUserName, ExchPassword, ExchSmtp, NotifyFolder) VALUES (@p0, @p1, @p2, @p3, @p4)", "GHOST", "ghost", "ghost-pw", "ghost@example.local", "Inbox")
+        End Try
     End Sub
 
     <Fact>

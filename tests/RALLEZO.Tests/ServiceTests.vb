@@ -37,6 +37,7 @@ Public Class SiteFixture
             Dim emp As String = "INSERT INTO tblEmployees ([Employee Code], strPassword, [First Name], Surname, Inactive) VALUES (@p0, @p1, @p2, @p3, @p4); SELECT SCOPE_IDENTITY()"
             Dim anna As Integer = Exec(cn, emp, "ANNA", "Secret", "Anna", "Baker", False)
             Exec(cn, emp, "OLD", "old", "Oscar", "Lind", True)
+            Exec(cn, emp, "TOM", "tom", "Tom", "Yates", False)
             ' Amounts hidden, brief timesheet off: the job's timesheet lines come back masked.
             Exec(cn, "INSERT INTO zstblSetup (AllowDisbursements, CBCodeLimitWorkType, JobsLimitedToAssigned, HideTSAmounts, BriefTimesheet, TsUpdateTaskActQty, TaskRestrictTs) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
                  True, True, False, True, False, True, False)
@@ -148,6 +149,10 @@ Public Class ServiceTests
         Assert.Equal(True, apps("HideTSAmounts"))
         Assert.Equal(True, apps("TsUpdTaskActQty"))
         Assert.Equal("j/n/Y", apps("ShortDate"))
+        ' A second login in the same session starts from the new user's settings.
+        reply = Post("Authorization.asmx/Login", "username", "tom", "password", "tom")
+        Assert.Equal("TOM", CType(reply("appcontrols"), Dictionary(Of String, Object))("CurrEmpCode"))
+        Assert.Equal("TOM", Row(Post("ListHandler.asmx/GetList?JobNum=J100", "type", "TaskCode"), 0)("m"))
     End Sub
 
     <Fact>

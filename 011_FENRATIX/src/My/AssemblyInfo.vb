@@ -1,0 +1,2 @@
+' The product name the main window's title shows (Application.ProductName).
+<Assembly: System.Reflection.AssemblyProduct("FENRATIX")>
