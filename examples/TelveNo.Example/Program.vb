@@ -19,7 +19,7 @@ Public Class SearchPage
         cities.Items.Add("Berlin")
         cities.Items.Add("Lisbon")
         Dim search As New DropDownListSearch With {.ID = "txtCity", .AddAfterCustomOnBlurAction = "validate();"}
-        search.Attributes("onKeyUp") = "count(this);"
+        search.Attributes("onkeyup") = "count(this);"
         form.Controls.Add(cities)
         form.Controls.Add(search)
         Controls.Add(form)
@@ -30,9 +30,9 @@ End Class
 Public Class PageHost
     Inherits MarshalByRefObject
 
-    Public Function Request(ByVal page As String) As String
+    Public Function Request(ByVal page As String, Optional ByVal query As String = "") As String
         Dim html As New StringWriter
-        HttpRuntime.ProcessRequest(New SimpleWorkerRequest(page, "", html))
+        HttpRuntime.ProcessRequest(New SimpleWorkerRequest(page, query, html))
         Return html.ToString
     End Function
 

@@ -7,13 +7,17 @@ Public Class TelveNoTests
     <Fact>
     Public Sub DropDownListSearch_OnAPage_EmitsSearchScriptAndMergesHandlers()
         Dim site As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../examples/TelveNo.Example/bin/Debug"))
-        Dim html As String = PageHost.Start(site).Request("search.aspx")
+        Dim host As PageHost = PageHost.Start(site)
+        Dim html As String = host.Request("search.aspx")
 
         Assert.Equal(1, html.Split(New String() {"function __DropDownListSearch_findOption("}, StringSplitOptions.None).Length - 1)
         Assert.Contains("function __DropDownListSearch_trim(value)", html)
-        ' The page's own onKeyUp handler is kept and the search call goes after it, aimed at the linked list.
-        Assert.Contains("onKeyUp=""count(this);; __DropDownListSearch_findOption(this.value, &#39;ddlCity&#39;);""", html)
-        Assert.Contains("onBlur=""JavaScript: this.value=&#39;&#39;;validate();""", html)
+        ' The page's own onkeyup handler is kept and the search call goes after it, aimed at the linked list.
+        Dim input As String = "onkeyup=""count(this); __DropDownListSearch_findOption(this.value, &#39;ddlCity&#39;);"" onBlur=""JavaScript: this.value=&#39;&#39;;validate();"""
+        Assert.Contains(input, html)
+        ' A postback brings the handlers back from view state: they are not merged again.
+        Dim viewState As String = Text.RegularExpressions.Regex.Match(html, "id=""__VIEWSTATE"" value=""([^""]*)""").Groups(1).Value
+        Assert.Contains(input, host.Request("search.aspx", "__VIEWSTATE=" & Uri.EscapeDataString(viewState)))
     End Sub
 
     <Fact>

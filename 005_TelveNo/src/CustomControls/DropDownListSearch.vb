@@ -61,7 +61,7 @@ Public Class DropDownListSearch
     End Property
 
     Private Function ConvertKeysCollectionToHashtable(ByRef InputAttributes As System.Web.UI.AttributeCollection) As Hashtable
-        Dim Output As New Hashtable
+        Dim Output As New Hashtable(StringComparer.OrdinalIgnoreCase)
         Dim tmpStr As String = ""
         For Each tmpStr In InputAttributes.Keys
             Output.Add(tmpStr, InputAttributes.Item(tmpStr))
@@ -87,7 +87,9 @@ Public Class DropDownListSearch
             CurrentAction = Trim(Me.Attributes.Item("onKeyUp"))
             ' Existing handlers of three characters or fewer are replaced rather than extended.
             If CurrentAction.Length > 3 Then
-                If CurrentAction.Substring(CurrentAction.Length - 2, 1) = ";" Then
+                If CurrentAction.EndsWith(CommandNewEvent) Then
+                    ' Merged on an earlier request and brought back by view state: kept as it is.
+                ElseIf CurrentAction.Substring(CurrentAction.Length - 1, 1) = ";" Then
                     ' When the checked character is ';', only a space is added; otherwise "; "
                     ' keeps the two scripts as separate statements.
                     Me.Attributes("onKeyUp") = Me.Attributes("onKeyUp") & " " & CommandNewEvent
@@ -107,7 +109,8 @@ Public Class DropDownListSearch
             CurrentAction = Trim(Me.Attributes.Item("onBlur"))
             ' Same merge rules as onKeyUp: handlers of three characters or fewer are replaced.
             If CurrentAction.Length > 3 Then
-                If CurrentAction.Substring(CurrentAction.Length - 2, 1) = ";" Then
+                If CurrentAction.EndsWith(EventAction) Then
+                ElseIf CurrentAction.Substring(CurrentAction.Length - 1, 1) = ";" Then
                     Me.Attributes("onBlur") = Me.Attributes("onBlur") & " " & EventAction
                 Else
                     Me.Attributes("onBlur") = Me.Attributes("onBlur") & "; " & EventAction
@@ -172,7 +175,7 @@ Public Class DropDownListSearch
             JavaScriptBuilder.Append("  var temp = value;" & Environment.NewLine)
             ' Captures the text between leading and trailing whitespace; replacing with $2 drops
             ' both ends.
-            JavaScriptBuilder.Append("  var obj = /^(\s*)([\W\w]*)(\b\s*$)/;" & Environment.NewLine)
+            JavaScriptBuilder.Append("  var obj = /^(\s*)([\W\w]*?)(\s*$)/;" & Environment.NewLine)
             JavaScriptBuilder.Append("" & Environment.NewLine)
             JavaScriptBuilder.Append("  if (obj.test(temp)) " & Environment.NewLine)
             JavaScriptBuilder.Append("  { " & Environment.NewLine)
