@@ -21,10 +21,10 @@ Public NotInheritable Class [Lib]
       End Function
 
       Public Shared Sub ExecuteSql(ByVal cn As SqlConnection, ByVal sql As String, ByVal useTransaction As Boolean)
-            ' GO is a batch separator, not T-SQL, so the script is cut at every line that starts
-            ' with GO and each piece is sent as its own batch. Multiline makes ^ match at the
-            ' start of each line.
-            Dim pats() As String = Regex.Split(sql, "^GO", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
+            ' GO is a batch separator, not T-SQL, so the script is cut at every line that holds
+            ' GO alone (maybe followed by a -- comment) and each piece is sent as its own batch.
+            ' Multiline makes ^ and $ match at the start and end of each line.
+            Dim pats() As String = Regex.Split(sql, "^GO[ \t]*(?:--.*)?\r?$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
             Dim trans As SqlTransaction = Nothing
 
             If useTransaction Then
@@ -45,7 +45,7 @@ Public NotInheritable Class [Lib]
                               Catch e As SqlException
                                     ' With a transaction, the first failing batch undoes every
                                     ' batch already run from this script.
-                                    If useTransaction Then
+                                    If useTransaction AndAlso trans.Connection IsNot Nothing Then
                                           trans.Rollback()
                                     End If
                                     Throw e

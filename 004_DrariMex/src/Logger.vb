@@ -20,10 +20,9 @@ Friend NotInheritable Class Logger
 
             _logFileFullName = System.IO.Path.Combine(temp, fileName)
 
-            ' The old file is deleted first, so the log only ever holds the latest run.
-            If File.Exists(_logFileFullName) Then File.Delete(_logFileFullName)
-
             Try
+                  ' The old file is deleted first, so the log only ever holds the latest run.
+                  If File.Exists(_logFileFullName) Then File.Delete(_logFileFullName)
                   _fileLogStreamWriter = New StreamWriter(_logFileFullName, False) 'Don't append to the file
             Catch ex As Exception
                   'do nothing
@@ -31,15 +30,15 @@ Friend NotInheritable Class Logger
       End Sub
 
       Public Shared Sub Write(ByVal message As String)
-            _fileLogStreamWriter.Write(message)
+            _fileLogStreamWriter?.Write(message)
             ' Flushes after every write so the log is complete up to the last step even if setup
             ' stops part-way.
-            _fileLogStreamWriter.Flush()
+            _fileLogStreamWriter?.Flush()
       End Sub
 
       Public Shared Sub WriteLine(ByVal message As String)
-            _fileLogStreamWriter.WriteLine(message)
-            _fileLogStreamWriter.Flush()
+            _fileLogStreamWriter?.WriteLine(message)
+            _fileLogStreamWriter?.Flush()
       End Sub
 
       Public Shared ReadOnly Property LogFileFullName() As String
@@ -49,8 +48,8 @@ Friend NotInheritable Class Logger
       End Property
 
       Public Shared Sub Dispose()
-            _fileLogStreamWriter.Flush()
-            _fileLogStreamWriter.Dispose()
+            _fileLogStreamWriter?.Flush()
+            _fileLogStreamWriter?.Dispose()
       End Sub
 
 End Class

@@ -235,6 +235,8 @@ Public Class ScriptManager
       ''' </summary>
       Private Sub InitializeScripts()
             Dim patternAndReplacement As New Dictionary(Of String, String)
+            ' A second call (the constructor with an environment mode) fills the list afresh.
+            _scripts.Clear()
             ' Passed only to scripts built with the dictionary, here Users.sql and spInit.sql.
             patternAndReplacement.Add("${DBPath}", _databaseSavePath)
             patternAndReplacement.Add("${DB}", _databaseName)

@@ -16,11 +16,11 @@ Public Class DrariMexTests
         Return cn
     End Function
 
-    Private Function Install() As ScriptManager
+    Private Function Install(Optional ByVal installer As ScriptManager = Nothing) As ScriptManager
         Using cn As SqlConnection = Connect()
             [Lib].ExecuteSql(cn, [Lib].GetMyResourceString("DrariMex.BaseSchema.sql"), False)
         End Using
-        Dim installer As New ScriptManager(mTarget.DataSource, mTarget.InitialCatalog, mTarget.UserID, mTarget.Password)
+        If installer Is Nothing Then installer = New ScriptManager(mTarget.DataSource, mTarget.InitialCatalog, mTarget.UserID, mTarget.Password)
         AddHandler installer.InstallationStarted, Sub() mEvents &= "started;"
         AddHandler installer.ProgressChanged, Sub(e) mProgress.Append(e.Message)
         AddHandler installer.InstallationEnded, Sub() mEvents &= "ended;"
@@ -47,6 +47,37 @@ Public Class DrariMexTests
         Assert.DoesNotContain("failed", progress)
         Using cn As SqlConnection = Connect(), cm As New SqlCommand("dbo.spLkUpRegisterType", cn) With {.CommandType = CommandType.StoredProcedure}
             cm.ExecuteReader().Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Run_WithAnEnvironmentMode_RunsEachScriptOnce()
+        Install(New ScriptManager(Nothing, "", mTarget.InitialCatalog, "", "Test") With {.Server = mTarget.DataSource, .UserId = mTarget.UserID, .Password = mTarget.Password}).Dispose()
+
+        Assert.Equal("started;ended;", mEvents)
+        Assert.Equal(1, mProgress.ToString.Split(New String() {"Executing tblJobs.sql"}, StringSplitOptions.None).Length - 1)
+    End Sub
+
+    <Fact>
+    Public Sub Example_InstallsWhenTheSetupLogCannotBeOpened()
+        Dim temp As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N"))
+        ' A folder where the log would go: the file cannot be opened.
+        Directory.CreateDirectory(Path.Combine(temp, "LWSetup.log"))
+        Dim example As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DrariMex.Example.exe")
+        Dim start As New ProcessStartInfo("mono", String.Join(" ", example, mTarget.DataSource, mTarget.InitialCatalog, mTarget.UserID, mTarget.Password)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        start.EnvironmentVariables("TMPDIR") = temp
+        Using p As Process = Process.Start(start)
+            Assert.EndsWith("Installation ended" & Environment.NewLine, p.StandardOutput.ReadToEnd())
+            p.WaitForExit()
+        End Using
+        Directory.Delete(temp, True)
+    End Sub
+
+    <Fact>
+    Public Sub ExecuteSql_CutsOnlyAtLinesHoldingGo()
+        Using cn As SqlConnection = Connect(), cm As New SqlCommand("SELECT Goods FROM dbo.Stock", cn)
+            [Lib].ExecuteSql(cn, "CREATE TABLE dbo.Stock (Id int," & vbCrLf & "Goods int)" & vbCrLf & "GO -- the table" & vbCrLf & "INSERT INTO dbo.Stock VALUES (1, 2)" & vbCrLf & "go" & vbCrLf, False)
+            Assert.Equal(2, CInt(cm.ExecuteScalar()))
         End Using
     End Sub
 
