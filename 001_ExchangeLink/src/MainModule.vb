@@ -52,9 +52,9 @@ Partial Module MainModule
         Dim InvalidSwitchList As New List(Of String)
         Dim sline As String()
         For Each s As String In args
-            ' Only the text between the first and second "=" is kept, so "/ewspwd=a=b" stores "a".
+            ' Everything after the first "=" is the value, so "/ewspwd=a=b" stores "a=b".
             ' A switch without "=" is marked present but keeps its empty value.
-            sline = s.Split("=")
+            sline = s.Split(New Char() {"="c}, 2)
             If sline IsNot Nothing AndAlso sline.Length >= 1 Then
                 ' Names match regardless of case, and values keep their case.
                 If mSwitch.ContainsKey(sline(0).ToLower) Then

@@ -35,6 +35,7 @@ Public Class ConfigurationClassv1
                 Case "/cfgfile"
                     If _pathFlag = False Then
                         Call SwitchProcess(iSwitch)
+                        _pathFlag = True
                     End If
                 Case "/app"
                     Call SwitchProcess(iSwitch)
@@ -125,9 +126,9 @@ Public Class ConfigurationClassv1
 
     Private Function AppSettingConfigExecute(ByVal switchObj As Switch) As String
         ' key = value
-        Dim sKeyValue() As String = switchObj.Value.Split(CChar("="))
+        Dim sKeyValue() As String = switchObj.Value.Split(New Char() {CChar("=")}, 2)
         Dim key As String = sKeyValue(0)
-        Dim value As String = sKeyValue(1)
+        Dim value As String = If(sKeyValue.Length > 1, sKeyValue(1), "")
 
         If _config.AppSettings.Settings(key) IsNot Nothing Then
             ' In Visual Basic, Nothing = "" is True, so the first test already covers a missing
@@ -144,9 +145,9 @@ Public Class ConfigurationClassv1
     End Function
 
     Private Function ExchangeURLExecute(ByVal switchObj As Switch) As String
-        Dim sKeyValue() As String = switchObj.Value.Split(CChar("="))
+        Dim sKeyValue() As String = switchObj.Value.Split(New Char() {CChar("=")}, 2)
         Dim key As String = sKeyValue(0)
-        Dim value As String = sKeyValue(1)
+        Dim value As String = If(sKeyValue.Length > 1, sKeyValue(1), "")
 
         ' The whole value replaces the stored connection string. Unlike /db, no connection test is
         ' made.
@@ -371,11 +372,12 @@ Public Class ConfigurationClassv1
 
     Private Function TestConnection(ByVal sqlConnBuilder As System.Data.SqlClient.SqlConnectionStringBuilder) As Boolean
 
-        ' Only server, database, user ID and password are copied. Other settings in the stored
-        ' string play no part in the test.
+        ' Only server, database, integrated security, user ID and password are copied. Other
+        ' settings in the stored string play no part in the test.
         Dim testBuilder As New System.Data.SqlClient.SqlConnectionStringBuilder
         testBuilder.DataSource = sqlConnBuilder.DataSource
         testBuilder.InitialCatalog = sqlConnBuilder.InitialCatalog
+        testBuilder.IntegratedSecurity = sqlConnBuilder.IntegratedSecurity
         testBuilder.UserID = sqlConnBuilder.UserID
         testBuilder.Password = sqlConnBuilder.Password
         Dim sqlConn As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(testBuilder.ConnectionString)

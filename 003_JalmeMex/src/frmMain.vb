@@ -229,6 +229,8 @@ Public Class frmMain
     ''' written, but unencrypted, and message 10 is reported.
     ''' </summary>
     Private Sub SuccessHandler(ByVal sending As Object, ByVal e As System.EventArgs) Handles mProcess.Exited
+        ' Exited can come before the last output lines; WaitForExit waits until they are read.
+        mProcess.WaitForExit()
         If mOutputMessage.ToString.EndsWith("Succeeded!") Then
             mLogMessage.AppendLine(DateTime.Now.ToString("yyyy.MM.dd hh:mm tt: ") & "aspnet_regiis.exe succeeded")
 

@@ -53,7 +53,7 @@ Public Class ExchangeStandIn
     Public ReadOnly StorePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".xml")
     Private ReadOnly mProcess As Process
 
-    Public Sub New(ByVal contacts As String)
+    Public Sub New(ByVal contacts As String, Optional ByVal password As String = "secret")
         File.WriteAllText(StorePath, "<Exchange xmlns=""http://schemas.microsoft.com/exchange/services/2006/types""><PublicFolders>" &
             "<Folder DisplayName=""Contacts"" FolderClass=""IPF.Contact"">" & contacts & "</Folder></PublicFolders></Exchange>")
         Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -61,7 +61,7 @@ Public Class ExchangeStandIn
         Port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
         listener.Stop()
         Dim exe As String = Path.Combine(Root, "stubs/Exchange/bin/Debug/Exchange.exe")
-        mProcess = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}"" admin:secret", exe, Port, StorePath)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        mProcess = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}"" admin:{3}", exe, Port, StorePath, password)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim line As String = mProcess.StandardOutput.ReadLine()
         If line Is Nothing OrElse Not line.StartsWith("Exchange stand-in listening") Then Throw New InvalidOperationException("Exchange stand-in did not start")
     End Sub
@@ -221,7 +221,7 @@ Public Class ExchangeLinkTests
 
     <Fact>
     Public Sub AllSixSwitches_SaveTheSettingsAndTestBothConnections()
-        Using exchange As New ExchangeStandIn("")
+        Using exchange As New ExchangeStandIn("", "se=cret")
             Dim old As String = "<?xml version=""1.0""?><configuration><connectionStrings>" &
                 "<add name=""LatiWeb"" connectionString=""Data Source=nowhere;Initial Catalog=Old;User ID=sa;Password=secret""/>" &
                 "<add name=""ExchangeFolderURI"" connectionString=""http://old.example/public/Old""/>" &
@@ -229,7 +229,7 @@ Public Class ExchangeLinkTests
                 "</connectionStrings><appSettings><add key=""ExchangeVersion"" value=""2003""/></appSettings></configuration>"
             Dim code As Integer
             Dim configPath As String = Nothing
-            Dim output As String = Run(old, String.Format("/sqlserver={0} /SQLDB={1} /ewsurl=http://127.0.0.1:{2} /ewsuser=admin /ewspwd=secret /ewsfolder=Contacts",
+            Dim output As String = Run(old, String.Format("/sqlserver={0} /SQLDB={1} /ewsurl=http://127.0.0.1:{2} /ewsuser=admin /ewspwd=se=cret /ewsfolder=Contacts",
                 mDb.Db.DataSource, mDb.Db.InitialCatalog, exchange.Port), code, configPath)
 
             Assert.Equal(0, code)
@@ -238,6 +238,7 @@ Public Class ExchangeLinkTests
             Assert.Contains("Data Source=" & mDb.Db.DataSource & ";Initial Catalog=" & mDb.Db.InitialCatalog & ";User ID=sa;Password=secret", saved)
             Assert.Contains("http://127.0.0.1:" & exchange.Port & "/public/Contacts", saved)
             Assert.Contains("""admin""", saved)
+            Assert.Contains("""se=cret""", saved)
         End Using
     End Sub
 

@@ -38,13 +38,23 @@ Public Class JalmeMexTests
     <Fact>
     Public Sub RunConfig_AppSwitch_EditsAppSettingsWithoutAConnectionTest()
         Dim config As String = NewConfig()
-        Dim result As String = New JalmeMex.ConfigurationClassv1().RunConfig({"/cfgfile:" & config, "/app:Theme=Green", "/app:Missing=1"})
+        Dim result As String = New JalmeMex.ConfigurationClassv1().RunConfig({"/cfgfile:" & config, "/app:Theme", "/app:Theme=Green=1", "/app:Missing=1"})
 
-        Assert.Contains("Theme = Green sucessfully modified", result)
+        Assert.Contains("Theme no value specified", result)
+        Assert.Contains("Theme = Green=1 sucessfully modified", result)
         Assert.Contains("Missing doesn't exist in appSettings section", result)
         Dim text As String = File.ReadAllText(config)
-        Assert.Contains("<add key=""Theme"" value=""Green"" />", text)
+        Assert.Contains("<add key=""Theme"" value=""Green=1"" />", text)
         Assert.Contains("Data Source=old;Initial Catalog=OldDb", text)
+    End Sub
+
+    <Fact>
+    Public Sub RunConfig_ExchUrlSwitch_ReplacesTheWholeConnectionString()
+        Dim config As String = NewConfig()
+        Dim result As String = New JalmeMex.ConfigurationClassv1().RunConfig({"/cfgfile:" & config, "/exchurl:Latiweb", "/exchurl:Latiweb=Data Source=srv;Initial Catalog=Db"})
+
+        Assert.Contains("Latiweb no value specified", result)
+        Assert.Contains("connectionString=""Data Source=srv;Initial Catalog=Db""", File.ReadAllText(config))
     End Sub
 
 End Class
