@@ -107,12 +107,13 @@ Public Class ClientConverter
       ' singleton pattern 
       If typelist Is Nothing Then
 
-        typelist = New List(Of Type)
+        Dim list As New List(Of Type)
 
-        typelist.Add(GetType(GALVATEC.Preview.Client.List.ClientInfo))
-        typelist.Add(GetType(GALVATEC.Preview.Client.ClientInfo))
-        typelist.Add(GetType(GALVATEC.Preview.Client.ClientEntry))
+        list.Add(GetType(GALVATEC.Preview.Client.List.ClientInfo))
+        list.Add(GetType(GALVATEC.Preview.Client.ClientInfo))
+        list.Add(GetType(GALVATEC.Preview.Client.ClientEntry))
 
+        typelist = list
       End If
       Return typelist
     End Get

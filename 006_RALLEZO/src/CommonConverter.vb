@@ -45,9 +45,10 @@ Public Class CommonConverter
     Get
       ' singleton pattern 
       If typelist Is Nothing Then
-        typelist = New List(Of Type)
-        typelist.Add(GetType(System.Collections.Specialized.NameValueCollection))
-        typelist.Add(GetType(Csla.Validation.BrokenRulesCollection))
+        Dim list As New List(Of Type)
+        list.Add(GetType(System.Collections.Specialized.NameValueCollection))
+        list.Add(GetType(Csla.Validation.BrokenRulesCollection))
+        typelist = list
       End If
       Return typelist
     End Get

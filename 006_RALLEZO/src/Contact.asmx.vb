@@ -22,7 +22,7 @@ Public Class Contact
 
     writer.RegisterConverter(New ContactConverter)
 
-    Dim list As GALVATEC.Preview.Contact.List.ContactList = GALVATEC.Preview.Contact.List.ContactList.GetList(gname, sname, email, clientId, "", tcontact)
+    Dim list As GALVATEC.Preview.Contact.List.ContactList = GALVATEC.Preview.Contact.List.ContactList.GetList(gname, sname, email, clientId, fname, tcontact)
     Dim sl As Csla.SortedBindingList(Of GALVATEC.Preview.Contact.List.ContactInfo) = New Csla.SortedBindingList(Of GALVATEC.Preview.Contact.List.ContactInfo)(list)
 
     ' A missing query value converts to 0. A non-numeric value throws.

@@ -77,9 +77,10 @@ Public Class ContactConverter
     Get
       ' singleton pattern 
       If typelist Is Nothing Then
-        typelist = New List(Of Type)
-        typelist.Add(GetType(GALVATEC.Preview.Contact.List.ContactInfo))
-        typelist.Add(GetType(GALVATEC.Preview.Contact.ContactEntry))
+        Dim list As New List(Of Type)
+        list.Add(GetType(GALVATEC.Preview.Contact.List.ContactInfo))
+        list.Add(GetType(GALVATEC.Preview.Contact.ContactEntry))
+        typelist = list
       End If
       Return typelist
     End Get

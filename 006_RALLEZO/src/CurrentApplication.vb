@@ -115,8 +115,7 @@ Public Module CurrentApplication
     End Function
 
     ''' <summary>
-    ''' The client-side patterns must match FormatDate's output. MediumDate2 has no case here and
-    ''' falls to "j/n/Y".
+    ''' The client-side patterns must match FormatDate's output.
     ''' </summary>
     Public Function GetClientDateFormat(ByVal format As AppDateFormat) As String
         Select Case format
@@ -124,6 +123,8 @@ Public Module CurrentApplication
                 Return "j F Y l"
             Case AppDateFormat.MediumDate
                 Return "j M y"
+            Case AppDateFormat.MediumDate2
+                Return "j M Y"
             Case Else
                 Return "j/n/Y"
         End Select
@@ -161,9 +162,9 @@ Public Module CurrentApplication
         End Get
         Set(ByVal value As Object)
             ' Expires 5 minutes after it is added, whatever the use, and may be evicted early at
-            ' low priority, so the getter can return Nothing. Cache.Add keeps an existing entry
-            ' with the same key, so setting it again before expiry does not replace the value.
-            Context.Cache.Add(key, value, Nothing, Date.Now.AddMinutes(5), System.Web.Caching.Cache.NoSlidingExpiration, System.Web.Caching.CacheItemPriority.Low, Nothing)
+            ' low priority, so the getter can return Nothing. Cache.Insert replaces an existing entry
+            ' with the same key.
+            Context.Cache.Insert(key, value, Nothing, Date.Now.AddMinutes(5), System.Web.Caching.Cache.NoSlidingExpiration, System.Web.Caching.CacheItemPriority.Low, Nothing)
         End Set
     End Property
 End Module

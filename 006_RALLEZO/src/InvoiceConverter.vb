@@ -42,8 +42,9 @@ Public Class InvoiceConverter
     Public Overrides ReadOnly Property SupportedTypes As System.Collections.Generic.IEnumerable(Of System.Type)
         Get
             If typelist Is Nothing Then
-                typelist = New List(Of Type)()
-                typelist.Add(GetType(GALVATEC.Preview.Invoice.List.InvoiceInfo))
+                Dim list As New List(Of Type)()
+                list.Add(GetType(GALVATEC.Preview.Invoice.List.InvoiceInfo))
+                typelist = list
             End If
             Return typelist
         End Get

@@ -17,8 +17,9 @@ Public Class JobRegConverter
     Public Overrides ReadOnly Property SupportedTypes As System.Collections.Generic.IEnumerable(Of System.Type)
         Get
             If typelist Is Nothing Then
-                typelist = New List(Of Type)
-                typelist.Add(GetType(Preview.Job.List.JobRegInfo))
+                Dim list As New List(Of Type)
+                list.Add(GetType(Preview.Job.List.JobRegInfo))
+                typelist = list
             End If
             Return typelist
         End Get
@@ -46,10 +47,11 @@ Public Class RegisterConverter
     Public Overrides ReadOnly Property SupportedTypes As System.Collections.Generic.IEnumerable(Of System.Type)
         Get
             If typelist Is Nothing Then
-                typelist = New List(Of Type)
-                typelist.Add(GetType(Preview.Register.List.RegisterInfo))
-                typelist.Add(GetType(Preview.Register.List.RegisterList.Criteria))
-                typelist.Add(GetType(Preview.Register.RegisterEntry))
+                Dim list As New List(Of Type)
+                list.Add(GetType(Preview.Register.List.RegisterInfo))
+                list.Add(GetType(Preview.Register.List.RegisterList.Criteria))
+                list.Add(GetType(Preview.Register.RegisterEntry))
+                typelist = list
             End If
             Return typelist
         End Get
@@ -173,11 +175,12 @@ Public Class TimesheetConverter
     Public Overrides ReadOnly Property SupportedTypes As System.Collections.Generic.IEnumerable(Of System.Type)
         Get
             If typelist Is Nothing Then
-                typelist = New List(Of Type)
-                typelist.Add(GetType(Preview.Timesheet.TimesheetInfo))
-                typelist.Add(GetType(TimesheetEntry.DummyTimesheet))
-                typelist.Add(GetType(Preview.Timesheet.Timesheet))
-                typelist.Add(GetType(BrokenRulesCollection))
+                Dim list As New List(Of Type)
+                list.Add(GetType(Preview.Timesheet.TimesheetInfo))
+                list.Add(GetType(TimesheetEntry.DummyTimesheet))
+                list.Add(GetType(Preview.Timesheet.Timesheet))
+                list.Add(GetType(BrokenRulesCollection))
+                typelist = list
             End If
             Return typelist
         End Get
@@ -264,10 +267,11 @@ Public Class TimesheetConverter
                 ok = Date.TryParse(start, dstart)
                 ok = ok AndAlso Date.TryParse(finish, dfinish)
                 ' Example: 09:00 to 17:30 gives 8 hours 30 minutes, so 8.5. The Days part of the
-                ' span is ignored. An end before the start gives a negative value, e.g. 22:00 to
-                ' 02:00 gives -20.
+                ' span is ignored. An end before the start falls on the next day, e.g. 22:00 to
+                ' 02:00 gives 4.
                 If (ChangingField = "start" OrElse ChangingField = "end") AndAlso ok Then
                     Dim hw As TimeSpan
+                    If dfinish < dstart Then dfinish = dfinish.AddDays(1)
                     hw = (dfinish - dstart)
                     hoursWorked = CSng(hw.Hours + (hw.Minutes / 60))
 

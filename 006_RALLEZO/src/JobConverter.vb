@@ -145,12 +145,13 @@ Public Class JobConverter
     Public Overrides ReadOnly Property SupportedTypes() As System.Collections.Generic.IEnumerable(Of Type)
         Get
             If typelist Is Nothing Then
-                typelist = New List(Of Type)
-                typelist.Add(GetType(GALVATEC.Preview.Job.List.JobInfo))
-                typelist.Add(GetType(GALVATEC.Preview.Job.JobInfo))
+                Dim list As New List(Of Type)
+                list.Add(GetType(GALVATEC.Preview.Job.List.JobInfo))
+                list.Add(GetType(GALVATEC.Preview.Job.JobInfo))
                 ' Listed so that deserialization of Criteria is routed to this converter.
-                typelist.Add(GetType(GALVATEC.Preview.Job.List.JobList.Criteria))
-                typelist.Add(GetType(GALVATEC.Preview.Job.List.JobRegInfo))
+                list.Add(GetType(GALVATEC.Preview.Job.List.JobList.Criteria))
+                list.Add(GetType(GALVATEC.Preview.Job.List.JobRegInfo))
+                typelist = list
             End If
             Return typelist
         End Get

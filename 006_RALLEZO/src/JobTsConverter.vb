@@ -8,8 +8,9 @@ Public Class JobTsConverter
     Public Overrides ReadOnly Property SupportedTypes As System.Collections.Generic.IEnumerable(Of System.Type)
         Get
             If typelist Is Nothing Then
-                typelist = New List(Of Type)
-                typelist.Add(GetType(Preview.Job.List.JobTsInfo))
+                Dim list As New List(Of Type)
+                list.Add(GetType(Preview.Job.List.JobTsInfo))
+                typelist = list
             End If
             Return typelist
         End Get

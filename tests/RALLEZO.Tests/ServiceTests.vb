@@ -226,6 +226,7 @@ Public Class ServiceTests
         Dim reply As Dictionary(Of String, Object) = Post("Contact.asmx/GetList", "gname", "", "sname", "", "fname", "", "tcontact", "", "email", "", "clientId", "C100")
         Assert.Equal(2, reply("count"))
         Assert.Equal("Dock", Row(reply, 0)("s"))
+        Assert.Equal(0, Post("Contact.asmx/GetList", "gname", "", "sname", "", "fname", "Hill%", "tcontact", "", "email", "", "clientId", "")("count"))
     End Sub
 
     <Fact>
