@@ -53,9 +53,7 @@ Public Class Authorization
       FormsAuthentication.SignOut()
     End If
 
-    ' The password is upper-cased before validation, so the check only ever sees upper-case
-    ' text; a Nothing password throws here instead of failing validation.
-    If Membership.ValidateUser(username, password.ToUpper()) Then
+    If Membership.ValidateUser(username, password) Then
       jr("validated") = True
       ' False gives a cookie that ends with the browser session rather than a persistent one.
       FormsAuthentication.SetAuthCookie(username, False)

@@ -13,6 +13,7 @@ Public Class ApplicationTests
     <Theory>
     <InlineData("7:45 pm", "7:45 PM")>
     <InlineData("7;45p", "7:45 PM")>
+    <InlineData("7:45p.m.", "7:45 PM")>
     <InlineData("24:00", "12:00 AM")>
     <InlineData("", "")>
     <InlineData("later", "")>

@@ -66,6 +66,11 @@ Public Class BusinessObjectTests
         Assert.Contains("Hours Worked must be a non-negative number", ts.BrokenRulesCollection.Select(Function(r) r.Description))
         ts.TsHoursWorked = 2
         Assert.DoesNotContain("Hours Worked must be a non-negative number", ts.BrokenRulesCollection.Select(Function(r) r.Description))
+
+        ' Times put right make the timesheet valid again.
+        ts.TsStartTime = "9:00 AM"
+        ts.TsEndTime = "5:30 PM"
+        Assert.True(ts.IsValid)
     End Sub
 
     <Fact>

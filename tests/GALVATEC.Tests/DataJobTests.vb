@@ -128,8 +128,7 @@ Public Class DataJobTests
     <Fact>
     Public Sub LoginSetsAnAdministratorPrincipalAndLogoutClearsIt()
         Try
-            ' The password is compared without regard to case.
-            Assert.True(CalbefenPrincipal.Login("ANNA", "secret"))
+            Assert.True(CalbefenPrincipal.Login("ANNA", "Secret"))
             Dim user As System.Security.Principal.IPrincipal = ApplicationContext.User
             Assert.IsType(Of CalbefenPrincipal)(user)
             Assert.True(user.Identity.IsAuthenticated)
@@ -147,6 +146,7 @@ Public Class DataJobTests
     <Theory>
     <InlineData("NOBODY", "x", "Employee code Is invalid")>
     <InlineData("ANNA", "wrong", "Password is invalid")>
+    <InlineData("ANNA", "secret", "Password is invalid")>
     <InlineData("OLD", "old", "Can't login. User is in-active.")>
     <InlineData("", "x", "Employee code is required")>
     Public Sub LoginFailsForUnknownInactiveOrWrongPassword(ByVal user As String, ByVal password As String, ByVal message As String)

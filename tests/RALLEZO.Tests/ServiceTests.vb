@@ -129,7 +129,7 @@ Public Class ServiceTests
     End Function
 
     Private Function LogIn() As Dictionary(Of String, Object)
-        Return Post("Authorization.asmx/Login", "username", "anna", "password", "secret")
+        Return Post("Authorization.asmx/Login", "username", "anna", "password", "Secret")
     End Function
 
     Private Shared Function Rows(ByVal reply As Dictionary(Of String, Object)) As Object()

@@ -48,13 +48,14 @@ Public Module DateTimeRule
         End If
         ' Matches a digit or space followed by p, a or a comma, case-insensitively for the letter.
         ' Every occurrence of the first match gets an "m". For example, "7:45p" becomes "7:45pm".
-        ' A lowercase "mm" from input such as "5pm" collapses back to "5pm".
+        ' A lowercase "mm" from input such as "5pm" collapses back to "5pm", and "7:45p.m." becomes
+        ' "7:45pm".
         Dim rPM As New System.Text.RegularExpressions.Regex("[\d\s](?i)[p,a]")
         If rPM.IsMatch(timeStr) Then
             Dim m As System.Text.RegularExpressions.Match = rPM.Match(timeStr)
             Dim tKey As String = m.Value
             timeStr = timeStr.Replace(tKey, tKey & "m")
-            timeStr = timeStr.Replace("mm", "m")
+            timeStr = timeStr.Replace("mm", "m").Replace("m.m.", "m")
             Return timeStr
         Else
             Return timeStr

@@ -11,7 +11,7 @@ Public Module Legacy
     ''' <remarks></remarks>
     Public Function LibIsNull(ByVal testVariable As Object) As Boolean
         Try
-            If testVariable Is Nothing Then
+            If testVariable Is Nothing OrElse testVariable Is DBNull.Value Then
                 LibIsNull = True
                 Exit Function
             End If
@@ -53,9 +53,9 @@ Public Module Legacy
                 Exit Function
             End If
             ' Midnight of the invoice day is compared against the current time, counting whole
-            ' days. For example, invoice on the 1st and now the 11th at 09:00 gives 10. Abs makes
-            ' future dates positive, and there is no upper cap.
-            intDaysPast = Math.Abs(DateTime.Now.Subtract(dteStartDate).Days)
+            ' days. For example, invoice on the 1st and now the 11th at 09:00 gives 10. Future dates
+            ' give negative days, and there is no upper cap.
+            intDaysPast = DateTime.Now.Subtract(dteStartDate).Days
             intInvoiceAge = CInt(intDaysPast)
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -81,7 +81,7 @@ Public Module Legacy
                 ageText = "Paid"
             Else
                 Dim intDays As Integer
-                intDays = IntInvoiceAge(dteInvoiceDate) \ 30
+                intDays = Math.Floor(IntInvoiceAge(dteInvoiceDate) / 30)
                 If intDays < 0 Then
                     ageText = "Less than Current"
                 ElseIf intDays = 0 Then

@@ -75,8 +75,8 @@ Public Class SpecDateTime
             ' "745pm".
             timeStr = timeStr.Replace(tKey, tKey & "m")
             ' Collapses the doubled lowercase "m" left when the input already had one, so "5pm"
-            ' stays "5pm".
-            timeStr = timeStr.Replace("mm", "m")
+            ' stays "5pm" and "7:45p.m." becomes "7:45pm".
+            timeStr = timeStr.Replace("mm", "m").Replace("m.m.", "m")
             Return timeStr
         Else
             Return timeStr

@@ -24,8 +24,8 @@ Public Class AccessRule
             Return mControlName
         End Get
         Set(ByVal Value As String)
-            If mControlName <> vControlName Then
-                mControlName = vControlName
+            If mControlName <> Value Then
+                mControlName = Value
                 MarkDirty()
             End If
         End Set
@@ -37,8 +37,8 @@ Public Class AccessRule
             Return mContainerName
         End Get
         Set(ByVal Value As String)
-            If mContainerName <> vContainerName Then
-                mContainerName = vContainerName
+            If mContainerName <> Value Then
+                mContainerName = Value
                 MarkDirty()
             End If
         End Set

@@ -73,8 +73,7 @@ Public Class CalbefenIdentity
 
                 Using dr As New Data.SafeDataReader(cm.ExecuteReader)
                     If dr.Read Then
-                        Dim ignoreCase As Boolean = True
-                        If String.Compare(criteria.Password, dr.GetString("strPassword"), ignoreCase) <> 0 Then
+                        If String.CompareOrdinal(criteria.Password, dr.GetString("strPassword")) <> 0 Then
                             Throw New Exception("Password is invalid")
                         End If
 

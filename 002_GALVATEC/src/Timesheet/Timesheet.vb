@@ -197,7 +197,7 @@ Namespace Timesheet
                     Return
                 End If
 
-                If mTsStartTime.Text <> Value Then
+                If mTsStartTime <> New SmartDate(Value) Then
                     mTsStartTime.Text = Value
                     If Not mTsStartTime.IsEmpty And Not mTsEndTime.IsEmpty Then
                         If mTsStartTime.CompareTo(mTsEndTime) > 0 Then
@@ -208,6 +208,7 @@ Namespace Timesheet
                             OnPropertyChanged("TsEndTime")
                         Else
                             mTsHoursWorked = CalcHours()
+                            Me.ValidationRules.CheckRules()
                         End If
                     End If
                     MarkDirty()
@@ -232,7 +233,7 @@ Namespace Timesheet
                     Return
                 End If
 
-                If mTsEndTime.Text <> Value Then
+                If mTsEndTime <> New SmartDate(Value) Then
                     mTsEndTime.Text = Value
                     If Not mTsStartTime.IsEmpty And Not mTsEndTime.IsEmpty Then
                         If mTsStartTime.CompareTo(mTsEndTime) > 0 Then
@@ -243,6 +244,7 @@ Namespace Timesheet
                             OnPropertyChanged("TsEndTime")
                         Else
                             mTsHoursWorked = CalcHours()
+                            Me.ValidationRules.CheckRules()
                         End If
                     End If
                     MarkDirty()
@@ -372,6 +374,8 @@ Namespace Timesheet
             If ts.mTsStartTime > ts.mTsEndTime Then
                 msg1 = "Start Time"
                 msg2 = " must be less than End Time"
+            ElseIf Not ts.mTsStartTime.IsEmpty And Not ts.mTsEndTime.IsEmpty Then
+                Return True
             Else
                 msg2 = " must be a time value"
             End If

@@ -1268,7 +1268,7 @@ Namespace Preview.Job
         End Property
 
         Protected Overrides Function GetIdValue() As Object
-            Return 0
+            Return mJobNumber
         End Function
 
 
