@@ -59,6 +59,7 @@ Public Class DatabaseFixture
             Ids("Sam") = Exec(cn, contact, "C100", True, "Mr", "Sam", "Ship", "Manager", "Operations", "sam@harbour.test", "0400 000 001", "key holder")
             Ids("Ivy") = Exec(cn, contact, "C100", False, "Ms", "Ivy", "Dock", "Clerk", DBNull.Value, "ivy@harbour.test", "0400 000 002", DBNull.Value)
             Ids("Hal") = Exec(cn, contact, "C200", True, "Dr", "Hal", "Field", DBNull.Value, DBNull.Value, "hal@hill.test", "0400 000 003", DBNull.Value)
+            Exec(cn, "UPDATE tblContacts SET Address = @p0, Suburb = @p1, State = @p2, PostCode = @p3 WHERE ContactID = @p4", "5 Dock Rd", "Sydney", "NSW", "2000", Ids("Ivy"))
             Dim invoice As String = "INSERT INTO tblInvoices (InvoiceRef, ClientCode, InvDate, InvAmnt, Receipts, ProductivityAmnt) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)"
             Exec(cn, invoice, "INV-1", "C100", New Date(2024, 1, 10), 1000D, 250D, 900D)
             Exec(cn, invoice, "INV-2", "C100", New Date(2024, 2, 10), 500D, 500D, 400D)
@@ -82,10 +83,10 @@ Public Class DatabaseFixture
             Exec(cn, "INSERT INTO tblEquipment (EquipCode, EquipDesc) VALUES (@p0, @p1)", "TS2", "Total station")
             Exec(cn, "INSERT INTO zstblFieldAttributes (FieldName, Attribute) VALUES (@p0, @p1)", "UserField1", "Visible")
 
-            Dim job As String = "INSERT INTO tblJobs ([Job Number], Client, JobType, txtJobName, [Job Description], [Work Status], [Job Date], StartDate, ExpectedEndDate, [Job Captain], [Sub Captain], [Street Number], [Street Name], Locality, QoutedAmnt, EstCost, EstHours, Units, DefCBCode, InstrPersonNo, Closed) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16, @p17, @p18, @p19, @p20)"
-            Exec(cn, job, "J100", "C100", "Survey", "Quay boundary", "Boundary survey", "Active", New Date(2024, 1, 15), New Date(2024, 1, 20), New Date(2024, 6, 30), Ids("ANNA"), "TOM", "1", "Quay St", "Sydney", 5000D, 3000D, 40, 3, "CB1", Ids("Sam"), False)
-            Exec(cn, job, "J200", "C200", "Set-out", "Ridge fence", "Fence set-out", "Quoted", New Date(2024, 5, 1), New Date(2024, 5, 6), New Date(2024, 5, 31), Ids("TOM"), DBNull.Value, "9", "Ridge Rd", "Orange", 800D, 500D, 8, 1, "CB2", DBNull.Value, False)
-            Exec(cn, job, "J300", "C100", "Survey", "Old wharf", "Wharf survey", "Done", New Date(2023, 2, 1), New Date(2023, 2, 1), New Date(2023, 3, 1), Ids("ANNA"), DBNull.Value, "3", "Wharf Rd", "Sydney", 100D, 50D, 1, 1, "CB1", DBNull.Value, True)
+            Dim job As String = "INSERT INTO tblJobs ([Job Number], Client, JobType, txtJobName, [Job Description], [Work Status], [Job Date], StartDate, ExpectedEndDate, [Job Captain], [Sub Captain], [Street Number], [Street Name], Locality, QoutedAmnt, EstCost, EstHours, Units, DefCBCode, InstrPersonNo, Closed, BillingContactNo, BillingAddrNo, strJobState, Country) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16, @p17, @p18, @p19, @p20, @p21, @p22, @p23, @p24)"
+            Exec(cn, job, "J100", "C100", "Survey", "Quay boundary", "Boundary survey", "Active", New Date(2024, 1, 15), New Date(2024, 1, 20), New Date(2024, 6, 30), Ids("ANNA"), "TOM", "1", "Quay St", "Sydney", 5000D, 3000D, 40, 3, "CB1", Ids("Sam"), False, Ids("Sam"), Ids("Ivy"), "NSW", "Australia")
+            Exec(cn, job, "J200", "C200", "Set-out", "Ridge fence", "Fence set-out", "Quoted", New Date(2024, 5, 1), New Date(2024, 5, 6), New Date(2024, 5, 31), Ids("TOM"), DBNull.Value, "9", "Ridge Rd", "Orange", 800D, 500D, 8, 1, "CB2", DBNull.Value, False, DBNull.Value, DBNull.Value, DBNull.Value, DBNull.Value)
+            Exec(cn, job, "J300", "C100", "Survey", "Old wharf", "Wharf survey", "Done", New Date(2023, 2, 1), New Date(2023, 2, 1), New Date(2023, 3, 1), Ids("ANNA"), DBNull.Value, "3", "Wharf Rd", "Sydney", 100D, 50D, 1, 1, "CB1", DBNull.Value, True, DBNull.Value, DBNull.Value, DBNull.Value, DBNull.Value)
 
             Dim ts As String = "INSERT INTO tblTimesheets ([Employee Code], [Date], [Job Number], [Work Type], [Work Description], tmeStart, tmeEnd, [Hours Worked], bolDisbursement, txtUnit, CBCode, [Cost Rate], Cost, [Charge Rate], Charge, [Invoice Number]) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15)"
             Exec(cn, ts, "ANNA", New Date(2024, 3, 4), "J100", "SV", "Field work", New Date(1899, 12, 30, 9, 0, 0), New Date(1899, 12, 30, 12, 30, 0), 3.5F, False, "HRS", "CB1", 50D, 175D, 100D, 350D, 0)
@@ -206,6 +207,7 @@ Public Class DataJobTests
         Assert.Equal("Sam Ship", info.PrimeContactName)
         Assert.Equal(CStr(mDb.Ids("Sam")), info.PrimeContactCode)
         Assert.Equal(150D, info.LumpSumExcess)
+        Assert.Equal("Retail", info.ClientType)
         Assert.Equal("Ann Ship" & vbCrLf & "Harbour Traders" & vbCrLf & "PO Box 7 Sydney 2000" & vbCrLf, info.GetClientDetails())
         Assert.True(Preview.Client.ClientInfo.GetClientInfo("C200").Inactive)
     End Sub
@@ -306,6 +308,8 @@ Public Class DataJobTests
         Assert.Equal({"Hill Farms"}, Preview.Lookup.ClientList.GetList("C2%").Select(Function(c) c.CompanyName).ToArray())
         Assert.Equal({"Customer:1:True", "Supplier:2:False"}, Preview.Lookup.ClientRelationList.GetList("").Select(Function(c) c.Description & ":" & c.Sort & ":" & c.Current).ToArray())
         Assert.Equal({"Type Customer", "Type Supplier"}, Preview.Lookup.ClientTypeList.GetList("").Select(Function(c) c.Description).ToArray())
+        Assert.Equal({"Supplier"}, Preview.Lookup.ClientRelationList.GetList("Sup%").Select(Function(c) c.Description).ToArray())
+        Assert.Equal({"Type Customer"}, Preview.Lookup.ClientTypeList.GetList("%Customer").Select(Function(c) c.Description).ToArray())
         Assert.Equal({"Done", "Open"}, Preview.Lookup.DiaryStatusList.GetList().Select(Function(c) c.StatusDesc).ToArray())
         ' Inactive employees are left out.
         Assert.Equal({"ANNA:Anna Baker", "TOM:Tom Reed"}, Preview.Lookup.EmpList.GetList().Select(Function(e) e.EmpCode & ":" & e.FullName).ToArray())
@@ -323,6 +327,18 @@ Public Class DataJobTests
         Assert.Equal("CB1", own(0).CBCode)
         Assert.Equal("Sam Ship", own(0).InstrPerson)
         Assert.Equal(3, own(0).Units)
+    End Sub
+
+    <Fact>
+    Public Sub LookupJobReadsBillingSiteCaptainsAndQuoteAndFiltersByClientName()
+        Dim job As Preview.Lookup.JobInfo = Preview.Lookup.JobList.GetList("ANNA", False, "Harbour%").Single()
+        Assert.Equal("J100", job.JobNumber)
+        Assert.Equal("Sam Ship", job.BillingContact)
+        Assert.Equal("5 Dock Rd Sydney NSW 2000", job.BillingAddress)
+        Assert.Equal({"NSW", "Australia"}, {job.StateId, job.CountryId})
+        Assert.Equal({"Anna", "Baker", "Tom", "Reed"}, {job.JobCaptainFirstName, job.JobCaptainSurname, job.SubCaptainFirstName, job.SubCaptainSurname})
+        Assert.Equal(5000D, job.ExTaxQuote)
+        Assert.Equal({"J100", "J200"}, Preview.Lookup.JobList.GetList().Select(Function(j) j.JobNumber).ToArray())
     End Sub
 
     <Fact>

@@ -355,6 +355,7 @@ Namespace Preview.Client
                             mCompany = dr.GetBoolean("IsCompany")
                             mIndGivenName = dr.GetString("IndGivenName")
                             mIndSurname = dr.GetString("IndSurname")
+                            mClientType = dr.GetString("ClientType")
                             mRelationship = dr.GetString("Relationship")
                             ' "Inactive" differs only in case from the "InActive" that ClientEntry
                             ' reads. SqlDataReader falls back to a case-insensitive name lookup

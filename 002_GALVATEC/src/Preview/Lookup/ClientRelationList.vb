@@ -83,6 +83,7 @@ Namespace Preview.Lookup
                 Using cm As SqlCommand = cn.CreateCommand
                     cm.CommandText = "spLkUpClientRelation"
                     cm.CommandType = CommandType.StoredProcedure
+                    cm.Parameters.AddWithValue("@filter", CType(criteria, Criteria).Filter)
 
                     Using dr As New SafeDataReader(cm.ExecuteReader)
                         Do While dr.Read()

@@ -642,7 +642,9 @@ Public Class JobInfo
             mInstrPersonNo = dr.GetInt32("InstrPersonNo")
             mInstrPerson = dr.GetString("InstrPerson")
             mBillingContactNo = dr.GetInt32("BillingContactNo")
+            mBillingContact = dr.GetString("BillingContact")
             mBillingAddrNo = dr.GetInt32("BillingAddrNo")
+            mBillingAddress = dr.GetString("BillingAddress")
             mDP = dr.GetString("DP")
             mClientReference = dr.GetString("ClientReference")
             ' CBCode is read from the DefCBCode column.
@@ -652,7 +654,9 @@ Public Class JobInfo
             mLot = dr.GetString("Lot")
             mStreetName = dr.GetString("StreetName")
             mLocality = dr.GetString("Locality")
+            mStateId = dr.GetString("strJobState")
             mPostCode = dr.GetString("PostCode")
+            mCountryId = dr.GetString("Country")
             ' GetValue with CDec takes any numeric column type CDec converts, for example a float
             ' 2.5 becomes 2.5D. A NULL gives Nothing, which CDec turns into 0.
             mLoadingDiscount = CDec(dr.GetValue("LoadingDiscount"))
@@ -662,7 +666,11 @@ Public Class JobInfo
             mCounty = dr.GetString("County")
             mSpecialDetails = dr.GetString("SpecialDetails")
             mJobCaptain = dr.GetString("JobCaptain")
+            mJobCaptainFirstName = dr.GetString("JobCaptainFirstName")
+            mJobCaptainSurname = dr.GetString("JobCaptainSurname")
             mSubCaptain = dr.GetString("SubCaptain")
+            mSubCaptainFirstName = dr.GetString("SubCaptainFirstName")
+            mSubCaptainSurname = dr.GetString("SubCaptainSurname")
             mEstHours = CDec(dr.GetValue("EstHours"))
             ' GetDecimal needs a SQL decimal or money column here. Any other type throws
             ' InvalidCastException.
@@ -671,6 +679,7 @@ Public Class JobInfo
             ' CInt rounds half to even: 2.5 gives 2, 3.5 gives 4. A NULL gives Nothing, which CInt
             ' turns into 0.
             mUnits = CInt(dr.GetValue("Units"))
+            mExTaxQuote = dr.GetDecimal("QoutedAmnt")
             mGLAccount = dr.GetString("GLAccount")
             mQuoteTaxType = dr.GetString("QuoteTaxType")
             mChargeOverrideType = dr.GetString("ChargeOverrideType")

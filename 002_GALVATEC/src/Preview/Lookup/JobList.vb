@@ -16,7 +16,7 @@ Public Class JobList
         End Function
 
         Public Shared Function GetList() As JobList
-            Return Csla.DataPortal.Fetch(Of JobList)()
+            Return Csla.DataPortal.Fetch(Of JobList)(New Criteria(Nothing, False, Nothing))
         End Function
 
         Public Shared Function GetList(ByVal empCode As String, ByVal jobLimitedToAssigned As Boolean) As JobList
@@ -65,6 +65,7 @@ Public Class JobList
                     ' the parameter unsent, so the procedure uses its default or fails.
                     cm.Parameters.AddWithValue("@empCode", crit.EmpCode)
                     cm.Parameters.AddWithValue("@jobLimitedToAssigned", crit.JobLimitedToAssigned)
+                    cm.Parameters.AddWithValue("@clientName", crit.ClientName)
                     Using dr As New Csla.Data.SafeDataReader(cm.ExecuteReader)
                         While dr.Read()
                             Me.Add(JobInfo.GetJobInfo(dr))

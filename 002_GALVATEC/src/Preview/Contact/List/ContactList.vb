@@ -103,7 +103,7 @@ Public Class ContactInfo
         End Property
         Protected Overrides Function GetIdValue() As Object
 
-            Return mGivenName
+            Return mContactId
 
         End Function
 

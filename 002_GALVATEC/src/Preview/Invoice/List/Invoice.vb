@@ -64,10 +64,10 @@ Public Class InvoiceInfo
     End Property
 
     ''' <summary>
-    ''' The client code is the identity, so every invoice in one list shares the same id.
+    ''' The invoice reference is the identity, so each invoice in a list has its own id.
     ''' </summary>
     Protected Overrides Function GetIdValue() As Object
-        Return mClientCode
+        Return mInvoiceRef
     End Function
 
     Public Overrides Function ToString() As String

@@ -33,6 +33,7 @@ Namespace Preview.Job.List
         Private mCbCode As String = ""
         Private mWorkDesc As String = ""
         Private mTaskCode As String = ""
+        Private mTimesheetNumber As Integer
         ''' <summary>
         ''' Stays False unless the two-argument factory passes True.
         ''' </summary>
@@ -143,7 +144,7 @@ Namespace Preview.Job.List
 
         Protected Overrides Function GetIdValue() As Object
 
-            Return mJobNumber
+            Return mTimesheetNumber
 
         End Function
 
@@ -210,6 +211,7 @@ Namespace Preview.Job.List
             mCbCode = dr.GetString("CBCode")
             mWorkDesc = dr.GetString("Description")
             mTaskCode = dr.GetString("TaskCode")
+            mTimesheetNumber = dr.GetInt32("TimesheetNumber")
 
         End Sub
 
