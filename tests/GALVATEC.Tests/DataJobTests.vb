@@ -274,7 +274,8 @@ Public Class DataJobTests
 
         Dim masked As Preview.Job.List.JobTsList = Preview.Job.List.JobTsList.GetList(New Preview.Job.List.JobTsList.Criteria("J100", True))
         Assert.Equal(0D, masked(1).Charge)
-        Assert.Equal(550D, masked.TotalCharge)
+        ' Hidden amounts stay out of the totals too.
+        Assert.Equal({0D, 0D, 0D}, {masked.TotalWIP, masked.TotalCharge, masked.TotalCost})
 
         Dim reg As Preview.Job.List.JobRegList = Preview.Job.List.JobRegList.GetList("J100")
         Assert.Equal({"Site access", "Plan approval"}, reg.Select(Function(r) r.Subject).ToArray())

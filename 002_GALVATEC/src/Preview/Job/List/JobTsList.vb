@@ -175,9 +175,9 @@ Namespace Preview.Job.List
                     Using dr As New SafeDataReader(cm.ExecuteReader)
                         Do While dr.Read()
 
-                            ' Totals and Add both read the current row, so both must run before
-                            ' the next Read moves the reader.
-                            Totals(dr)
+                            ' Totals (skipped when amounts are hidden) and Add both read the current
+                            ' row, so both must run before the next Read moves the reader.
+                            If Not crit.HideTsAmount Then Totals(dr)
                             Me.Add(JobTsInfo.GetJobTsInfo(dr, crit.HideTsAmount))
                         Loop
                     End Using
