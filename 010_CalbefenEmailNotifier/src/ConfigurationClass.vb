@@ -147,9 +147,9 @@ Public Class ConfigurationClassv1
         Dim key As String
         Dim value As String
         Dim splitchar() As Char = New Char() {"="c}
-        ' The split is on every "=", and only the first two parts are used. For "Key=a=b" the key
-        ' is "Key" and the value is "a". A value with no "=" throws on index 1.
-        keyAndValues = keyAndValue.Split(splitchar)
+        ' The split is on the first "=" only. For "Key=a=b" the key is "Key" and the value is
+        ' "a=b". A value with no "=" throws on index 1.
+        keyAndValues = keyAndValue.Split(splitchar, 2)
         key = keyAndValues(0)
         value = keyAndValues(1)
 
@@ -174,7 +174,7 @@ Public Class ConfigurationClassv1
         Dim value As String
         Dim splitchar() As Char = New Char() {"="c}
 
-        keyAndValues = keyAndValue.Split(splitchar)
+        keyAndValues = keyAndValue.Split(splitchar, 2)
         key = keyAndValues(0)
         value = keyAndValues(1)
 

@@ -55,6 +55,7 @@ Public Class ErrorLogReader
             ' unchanged.
             If mlstNum = tStr Then    'find last notification No.
                 getNextNo(cnt)
+                sr.Close()
                 Return
             End If
         End While
@@ -74,12 +75,14 @@ Public Class ErrorLogReader
                     'do nothing
                 Else
                     getNextStr(cnt)
+                    sr.Close()
                     Return
                 End If
             Else
                 sr.ReadLine()
             End If
         End While
+        sr.Close()
     End Sub
 
     'get new errors
@@ -98,14 +101,15 @@ Public Class ErrorLogReader
                 sr.ReadLine()
             End If
         End While
+        sr.Close()
     End Sub
 
     'get error no.
     Private Function getNo(ByVal str As String) As String
         Dim num As String = ""
         ' Expects each line to carry the error number from index 31 up to a "]" no later than
-        ' index 45, so at most 15 characters are taken.
-        For i As Integer = 31 To 45
+        ' index 45, so at most 15 characters are taken; a shorter line gives what it has there.
+        For i As Integer = 31 To Math.Min(45, str.Length - 1)
             If str.Chars(i) = "]" Then Exit For
             num += str.Chars(i)
         Next
@@ -131,6 +135,7 @@ Public Class ErrorLogReader
                 cntL += 1
             End If
         End While
+        sr.Close()
         Return isNew
     End Function
 
@@ -144,6 +149,7 @@ Public Class ErrorLogReader
                 ' False.
                 If sr.ReadLine() <> "" Then fReturn = True
             Loop
+            sr.Close()
 
         Catch ex As Exception
             fReturn = False

@@ -708,6 +708,6 @@ Public NotInheritable Class Helper
     ''' </summary>
     Public Shared Function IsEmailValid(ByVal email As String) As Boolean
         Dim newaddress As String = email.Trim()
-        Return Regex.IsMatch(newaddress, "^[\w\.\-]+@[a-zA-Z0-9\-]+(\.[a-zA-Z0-9\-]{1,})*(\.[a-zA-Z]{2,3}){1,2}$")
+        Return Regex.IsMatch(newaddress, "^[\w\.\-]+@[a-zA-Z0-9\-]+(\.[a-zA-Z0-9\-]{1,})*(\.[a-zA-Z]{2,}){1,2}$")
     End Function
 End Class

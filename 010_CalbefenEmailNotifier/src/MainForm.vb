@@ -1083,7 +1083,7 @@ Public Class MainForm
                                 End If
 
                                 If IsDBNull(dr.GetValue(3)) Then
-                                    dtNewRow.Item("dteRegisterDateSort") = ""
+                                    dtNewRow.Item("dteRegisterDateSort") = DBNull.Value
                                 Else
                                     dtNewRow.Item("dteRegisterDateSort") = dr.GetValue(3)
                                 End If
@@ -1305,7 +1305,12 @@ Public Class MainForm
                 If status = SmtpStatusCode.MailboxBusy OrElse status = SmtpStatusCode.MailboxUnavailable Then
                     mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Delivery failed - retrying in 5 seconds.")
                     Thread.Sleep(5000)
-                    client.Send(mail)
+                    Try
+                        client.Send(mail)
+                    Catch exRetry As Exception
+                        mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Failed to deliver message to " & sendto & " - " & exRetry.Message)
+                        successful = False
+                    End Try
                 Else
                     mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Failed to deliver message to " & sendto & " - " & ex.InnerExceptions(i).FailedRecipient)
                     successful = False
@@ -1413,7 +1418,12 @@ Public Class MainForm
                 If status = SmtpStatusCode.MailboxBusy OrElse status = SmtpStatusCode.MailboxUnavailable Then
                     mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Delivery failed - retrying in 5 seconds.")
                     Thread.Sleep(5000)
-                    client.Send(mail)
+                    Try
+                        client.Send(mail)
+                    Catch exRetry As Exception
+                        mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Failed to deliver message to " & sendto & " - " & exRetry.Message)
+                        successful = False
+                    End Try
                 Else
                     mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Failed to deliver message to " & sendto & " - " & ex.InnerExceptions(i).FailedRecipient)
                     successful = False
@@ -1582,7 +1592,7 @@ Public Class MainForm
                             End If
 
                             If IsDBNull(dr.GetValue(3)) Then
-                                dtNewRow.Item("dteRegisterDateSort") = ""
+                                dtNewRow.Item("dteRegisterDateSort") = DBNull.Value
                             Else
                                 dtNewRow.Item("dteRegisterDateSort") = dr.GetValue(3)
                             End If
@@ -1648,7 +1658,7 @@ Public Class MainForm
                 Using cmd As IDbCommand = con.CreateCommand
                     Dim dateNow As String = Format(Now, "MM/dd/yyyy")
                     Dim schedLastSentTimeStr As String = ""
-                    If (schedSendFull = False) AndAlso (Now.Date > schedLastFullSend.Date) AndAlso (Format(Now, "t") > Format(DateTime.Parse(nSetup.NotifyTime), "t")) Then
+                    If (schedSendFull = False) AndAlso (Now.Date > schedLastFullSend.Date) AndAlso (Now.TimeOfDay > DateTime.Parse(nSetup.NotifyTime).TimeOfDay) Then
                         schedSendFull = True
                     End If
 

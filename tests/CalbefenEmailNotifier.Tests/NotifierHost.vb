@@ -91,7 +91,7 @@ Public Class Notifier
 
 End Class
 
-''' <summary>An SMTP server on 127.0.0.1 that keeps what it is sent; it offers AUTH and refuses STARTTLS.</summary>
+''' <summary>An SMTP server on 127.0.0.1 that keeps what it is sent; it offers AUTH, refuses STARTTLS and answers 450 (mailbox busy) for a busy... recipient.</summary>
 Public Class SmtpSink
     Implements IDisposable
 
@@ -186,6 +186,8 @@ Public Class SmtpSink
                 ElseIf command.StartsWith("MAIL FROM:") Then
                     mail.From = line.Substring(10).Trim().Trim("<"c, ">"c)
                     writer.WriteLine("250 ok")
+                ElseIf command.StartsWith("RCPT TO:<BUSY") Then
+                    writer.WriteLine("450 mailbox busy")
                 ElseIf command.StartsWith("RCPT TO:") Then
                     mail.To.Add(line.Substring(8).Trim().Trim("<"c, ">"c))
                     writer.WriteLine("250 ok")

@@ -264,6 +264,17 @@ Public Class NotifierJobTests
     End Sub
 
     <Fact>
+    Public Sub QueuedMails_ABusyMailboxThatStaysBusy_KeepsItsMail_AndTheSentOnesAreStillDeleted()
+        QueueMail(Mail("ANN"))
+        QueueMail("busy" & mToken & "@example.com")
+        Start(True)
+        N.Call("WorkflowTimer_Elapsed", Nothing, Nothing)
+
+        Assert.Single(mSmtp.Mails())
+        Assert.Equal("busy" & mToken & "@example.com", Sql("SELECT EmailAddr FROM tblEmailItem"))
+    End Sub
+
+    <Fact>
     Public Sub FailedSend_SslRefusedByTheServer_KeepsTheQueuedMail_AndLogsTheError()
         Sql("UPDATE zstblSetup SET NotifySmtpUseSSL = 1")
         QueueMail(Mail("ANN"))
@@ -319,6 +330,25 @@ Public Class NotifierJobTests
         Assert.Contains("Line one<br>Line two", sent.Element(t + "Body").Value)
         Assert.Empty(mSmtp.Mails())
         Assert.Equal(0, Sql("SELECT COUNT(*) FROM tblEmailItem"))
+    End Sub
+
+    <Fact>
+    Public Sub ConfigTool_AppAndExchurlSwitches_KeepAValueWithAnEqualsSign()
+        File.Copy(GetType(CalbefenEmailNotifier.MainForm).Assembly.Location & ".config", mConfig)
+        Dim result As String = New CalbefenEmailNotifier.ConfigurationClassv1().RunConfig({"/cfgfile:" & mConfig, "/app:EwsUrl=http://mail/ews?a=1", "/exchurl:Connectionstring=Data Source=x"})
+        Assert.Contains("EwsUrl = http://mail/ews?a=1 sucessfully modified", result)
+        Assert.Contains("Connectionstring = Data Source=x sucessfully modified", result)
+    End Sub
+
+    <Fact>
+    Public Sub ErrorLogReader_ListsTheLinesAfterTheLastNumber_PastABlankLine_AndClosesTheLog()
+        Dim log As String = Path.Combine(Path.GetDirectoryName(mConfig), "notify.log")
+        File.WriteAllLines(log, {New String("-"c, 31) & "7] old", New String("-"c, 31) & "8] new", ""})
+        Dim reader As New CalbefenEmailNotifier.ErrorLogReader With {.LogPath = log, .lstNum = "7"}
+        reader.getKey()
+        Assert.Equal({New String("-"c, 31) & "8] new", ""}, reader.logsList)
+        Assert.True(reader.hasNewError() AndAlso reader.hasItems())
+        File.Open(log, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
     End Sub
 
 End Class
