@@ -23,9 +23,11 @@ Public NotInheritable Class MailManager
     ''' Each direct New builds its own empty collections.
     ''' </summary>
     Public Shared Function GetInstance() As MailManager
-        If mInstance Is Nothing Then
-            mInstance = New MailManager
-        End If
+        SyncLock GetType(MailManager)
+            If mInstance Is Nothing Then
+                mInstance = New MailManager
+            End If
+        End SyncLock
 
         Return mInstance
     End Function
@@ -56,8 +58,8 @@ Public NotInheritable Class MailManager
 
         If e IsNot Nothing Then
             SyncLock mExchgIdList
-                If mExchgIdList.ContainsKey(e.ToCombineKey) Then
-                    mExchgIdList.Remove(e.ToCombineKey)
+                If mExchgIdList.ContainsKey(e.EmpCode) AndAlso mExchgIdList(e.EmpCode).ContainsKey(e.ToCombineKey) Then
+                    mExchgIdList(e.EmpCode).Remove(e.ToCombineKey)
                 End If
             End SyncLock
             w.EmpCode = e.EmpCode

@@ -520,7 +520,7 @@ Public Class UserMailbox
                 folderlist(x) = folderlist(x).Trim()
 
                 If folderlist(x).EndsWith("\") = True Then
-                    folderlist(x) = folderlist(x).Replace("\", "")
+                    folderlist(x) = folderlist(x).TrimEnd("\"c)
                 End If
 
                 ' Blank entries, such as those from "a;;b" or a trailing semicolon, are skipped.
@@ -531,9 +531,10 @@ Public Class UserMailbox
 
                     f = Nothing
                     ' Walks the path one level at a time. Each search is shallow under the folder
-                    ' found for the previous level, starting from Nothing.
+                    ' found for the previous level, starting from Nothing. A level not found ends it.
                     For y As Integer = 0 To folders.Length - 1
                         f = factory.FindUserDefFolder(mMailbox, f, folders(y), FolderQueryTraversalType.Shallow)
+                        If f Is Nothing Then Exit For
                     Next
 
                     ' Notification folders that cannot be resolved fall back to Calendar. The

@@ -246,8 +246,8 @@ Public Class frmMain
 
     ''' <summary>
     ''' Stopping first keeps ticks from piling up while a pull runs; calling RunWorkerAsync on a
-    ''' busy BackgroundWorker throws. RunWorkerCompleted restarts the timer, so the next pull waits
-    ''' a full interval after this one ends.
+    ''' busy BackgroundWorker throws. RunWorkerCompleted restarts the timer unless it was stopped
+    ''' meanwhile, so the next pull waits a full interval after this one ends.
     ''' </summary>
     Private Sub PullTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PullTimer.Tick
         'Stop the timer
@@ -365,11 +365,11 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Restarts regardless of the toggle button state.
+    ''' Restarts only while the toggle button is on, so a stop clicked during the pull holds.
     ''' </summary>
     Private Sub PullBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles PullBackgroundWorker.RunWorkerCompleted
         'Restart timer
-        PullTimer.Start()
+        If CBool(tsiStartTimer.Tag) Then PullTimer.Start()
     End Sub
 
     ''' <summary>

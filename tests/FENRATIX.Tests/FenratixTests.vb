@@ -237,6 +237,9 @@ Public Class FenratixTests
             Assert.Equal("Stop Timer", Member(Of ToolStripButton)(f, "tsiStartTimer").Text)
             f.Timer_ToggleButton()
             Assert.False(timer.Enabled)
+            ' A pull that was running when Stop was clicked ends: the timer stays stopped.
+            GetType(frmMain).GetMethod("PullBackgroundWorker_RunWorkerCompleted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
+            Assert.False(timer.Enabled)
         End Using
     End Sub
 
