@@ -78,9 +78,9 @@ Public Class frmMain
 
                 For Each commLine In NewArgs
                     ' Only the text before the first "=" is the switch and only the part after it
-                    ' is the value. For example "/ewspwd=a=b" gives the value "a". Switch names
+                    ' is the value. For example "/ewspwd=a=b" gives the value "a=b". Switch names
                     ' are matched case-insensitively and a repeated switch keeps the last value.
-                    bNewArgs = commLine.Split("="c)
+                    bNewArgs = commLine.Split(New Char() {"="c}, 2)
 
                     If Not bNewArgs Is Nothing Then
                         If bNewArgs.Length > 0 Then

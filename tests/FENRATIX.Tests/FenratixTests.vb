@@ -195,14 +195,14 @@ Public Class FenratixTests
         mFx.Exec("DELETE FROM zstblSetupEx")
 
         Dim start As New ProcessStartInfo("mono", String.Format("""{0}"" /sqlserver={1} /sqldb={2} /ewsurl={3} /ewsuser=svc /ewspwd=svc-pw",
-            Path.Combine(dir, "FENRATIX.exe"), mFx.Db.DataSource, mFx.Db.InitialCatalog, mFx.EwsUrl)) With {.UseShellExecute = False}
+            Path.Combine(dir, "FENRATIX.exe"), mFx.Db.DataSource, mFx.Db.InitialCatalog, mFx.EwsUrl & "?a=b")) With {.UseShellExecute = False}
         Using p As Process = Process.Start(start)
             Assert.True(p.WaitForExit(60000))
             Assert.Equal(0, p.ExitCode)
         End Using
 
         Assert.Contains("Data Source=" & mFx.Db.DataSource & ";Initial Catalog=" & mFx.Db.InitialCatalog, File.ReadAllText(Path.Combine(dir, "FENRATIX.exe.config")))
-        Assert.Equal(mFx.EwsUrl, mFx.Exec("SELECT KeyValue FROM zstblSetupEx WHERE KeyField = 'Setup.Exchange.EwsUrl'"))
+        Assert.Equal(mFx.EwsUrl & "?a=b", mFx.Exec("SELECT KeyValue FROM zstblSetupEx WHERE KeyField = 'Setup.Exchange.EwsUrl'"))
         Assert.Equal("svc", mFx.Exec("SELECT KeyValue FROM zstblSetupEx WHERE KeyField = 'Setup.Exchange.Username'"))
     End Sub
 

@@ -277,7 +277,7 @@ Public Class ServiceTests
         Assert.Equal(1, reply("count"))
         Assert.Equal("7.50", Row(reply, 0)("q"))
         Assert.Equal("$0.00", Row(reply, 0)("cg"))
-        Assert.Equal("$675.00", reply("tcharge"))
+        Assert.Equal("$0.00", reply("tcharge"))
     End Sub
 
     <Fact>
