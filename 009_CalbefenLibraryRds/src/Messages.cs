@@ -224,12 +224,18 @@ namespace Calbefen.Library.Rds
                             var encodedStringBytes = Convert.FromBase64String(str);
                             var scrubbedData = Encoding.ASCII.GetString(encodedStringBytes);
 
-                            var dataSplit2 = scrubbedData.Split(new char[] { ';' }, StringSplitOptions.RemoveEmptyEntries);
+                            // A part with no '=' is the rest of the value before it, which held a ';'.
+                            var dataSplit2 = new List<string>();
+                            foreach (var part in scrubbedData.Split(new char[] { ';' }, StringSplitOptions.RemoveEmptyEntries))
+                            {
+                                if (part.IndexOf('=') < 0 && dataSplit2.Count > 0) dataSplit2[dataSplit2.Count - 1] += ";" + part;
+                                else dataSplit2.Add(part);
+                            }
 
                             foreach (var s2 in dataSplit2)
                             {
                                 var eqIndex = s2.IndexOf('=');
-                                // Keeps everything before the '='. A part with no '='
+                                // Keeps everything before the '='. A first part with no '='
                                 // makes the length negative and throws.
                                 var keyName = s2.Substring(0, eqIndex);
                                 var value = s2.Substring(eqIndex + 1);
@@ -253,7 +259,9 @@ namespace Calbefen.Library.Rds
                         if (os != "\0")
                         {
                             //  File::testfile.txt,Contents::asdasd
-                            var commaSplit = os.Split(new char[] { ',' });
+                            // Split at the last ',', as the path may hold one and Base64 holds none.
+                            var comma = os.LastIndexOf(',');
+                            var commaSplit = new[] { os.Substring(0, comma), os.Substring(comma + 1) };
                             //  File::testfile.txt
                             var fileNameSplit = commaSplit[0].Split(new[] { "::" }, StringSplitOptions.None);
                             // Contents::asdasd

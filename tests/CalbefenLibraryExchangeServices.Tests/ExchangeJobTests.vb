@@ -140,4 +140,20 @@ Public Class ExchangeJobTests
         Dim gone As WebException = Assert.Throws(Of WebException)(Sub() store.PropFind(url, ExchangePerson.ReadRequest, "0"))
         Assert.Equal(HttpStatusCode.NotFound, CType(gone.Response, HttpWebResponse).StatusCode)
     End Sub
+
+    <Fact>
+    Public Sub WebDavFilesAContactByItsNameAndReadsAddressesWithoutQuotesOrBrackets()
+        Dim store As New ExchangeStoreRequest("anna", "secret")
+        Dim person As New ExchangePerson With {.FileName = "C002_1.eml", .FirstName = "Jane", .MiddleName = "Q", .SurName = "Doe"}
+        Dim url As String = ExchangeStoreRequest.ItemUrl(mServer.PublicFolderUrl("Contacts"), person)
+        store.PropPatch(url, person.SaveRequest.Replace("</a:prop>",
+            "<c:email1>jane@example.org</c:email1><c:email2>Jane Doe &lt;jd@example.org&gt;</c:email2></a:prop>"))
+
+        Dim back As New ExchangePerson(store.PropFind(url, ExchangePerson.ReadRequest, "0"))
+        Assert.Equal("Jane Q Doe", back.ContactName)
+        Assert.Equal("jane@example.org", back.EMail1.Address)
+        Assert.Equal("jd@example.org", back.EMail2.Address)
+        Assert.Equal("Jane Doe", back.EMail2.DisplayName)
+        store.Delete(url)
+    End Sub
 End Class

@@ -62,4 +62,17 @@ public class RdsMessageTests
         Assert.Equal("hello", Encoding.ASCII.GetString(back.Files[0].Contents));
         Assert.Empty(back.Files[1].Contents);
     }
+
+    [Fact]
+    public void AccessCompatText_RoundTrip_KeepsSemicolonsInValuesAndCommasInPaths()
+    {
+        var m = new RdsMessage();
+        m.AddPayload("1", "Note", "bring plans; call first");
+        m.AddFile("plans, v2.txt", Encoding.ASCII.GetBytes("hello"));
+        var back = RdsMessage.CreateMessageFromStringAccessCompat(m.ToStringAccessCompat());
+
+        Assert.Equal("Note=bring plans; call first;", back.Payloads[0].ToString());
+        Assert.Equal("plans, v2.txt", back.Files[0].FilePath);
+        Assert.Equal("hello", Encoding.ASCII.GetString(back.Files[0].Contents));
+    }
 }

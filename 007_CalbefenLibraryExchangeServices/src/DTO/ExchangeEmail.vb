@@ -16,14 +16,16 @@ Public Class ExchangeEmail
         'First, lets find the mail address
         nStart = ExchangeEmailString.LastIndexOf("<") + 1
         nEnd = ExchangeEmailString.LastIndexOf(">")
+        If nEnd < nStart Then nEnd = ExchangeEmailString.Length
         mailAddress = ExchangeEmailString.Substring(nStart, nEnd - nStart)
 
         'Lets see if we have a display Name
-        ExchangeEmailString = ExchangeEmailString.Substring(0, nStart - 1).Trim
+        ExchangeEmailString = ExchangeEmailString.Substring(0, Math.Max(nStart - 1, 0)).Trim
         If ExchangeEmailString.Length > 0 Then
             'We probably have something
             nStart = ExchangeEmailString.IndexOf("""") + 1
             nEnd = ExchangeEmailString.LastIndexOf("""")
+            If nEnd < nStart Then nEnd = ExchangeEmailString.Length
             mailDisplayName = ExchangeEmailString.Substring(nStart, nEnd - nStart)
         End If
     End Sub

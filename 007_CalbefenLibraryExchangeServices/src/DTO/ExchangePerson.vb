@@ -359,8 +359,8 @@ Public Class ExchangePerson
                         Title = xmlProperty.InnerText
                     Case "urn:schemas:contacts:organizationmainphone"
                         OrganizationPhone = xmlProperty.InnerText
-                    ' The value must be in the "display" <address> form. The ExchangeEmail string
-                    ' constructor throws otherwise, including on an empty value.
+                    ' The value is in the "display" <address> form; the quotes, or the display name
+                    ' and brackets, may be left out.
                     Case "urn:schemas:contacts:email1"
                         EMail1 = New ExchangeEmail(xmlProperty.InnerText)
                     Case "urn:schemas:contacts:email2"
@@ -407,24 +407,24 @@ Public Class ExchangePerson
             ' These two values mark the item as a contact.
             SaveRequest &= "<a:contentclass>urn:content-classes:person</a:contentclass>"
             SaveRequest &= "<e:outlookmessageclass>IPM.Contact</e:outlookmessageclass>"
-            ' fileas is always sent. When ContactName is Nothing, the local ContactName is still
-            ' "" at this point, so an empty fileas is written.
-            If Not Me.ContactName Is Nothing Then
-                SaveRequest &= "<c:fileas>" & ToXMLData(Me.ContactName) & "</c:fileas>"
-            Else
-                SaveRequest &= "<c:fileas>" & ToXMLData(ContactName) & "</c:fileas>"
-            End If
             If Not Me.FirstName Is Nothing Then
                 SaveRequest &= "<c:givenName>" & ToXMLData(Me.FirstName) & "</c:givenName>"
                 ContactName = Me.FirstName
             End If
             If Not Me.MiddleName Is Nothing Then
                 SaveRequest &= "<c:middlename>" & ToXMLData(Me.MiddleName) & "</c:middlename>"
-                ContactName = " " & Me.MiddleName
+                ContactName &= " " & Me.MiddleName
             End If
             If Not Me.SurName Is Nothing Then
                 SaveRequest &= "<c:sn>" & ToXMLData(Me.SurName) & "</c:sn>"
-                ContactName = " " & Me.SurName
+                ContactName &= " " & Me.SurName
+            End If
+            ' fileas is always sent. When ContactName is Nothing, the name built from the parts
+            ' above is written.
+            If Not Me.ContactName Is Nothing Then
+                SaveRequest &= "<c:fileas>" & ToXMLData(Me.ContactName) & "</c:fileas>"
+            Else
+                SaveRequest &= "<c:fileas>" & ToXMLData(ContactName.Trim) & "</c:fileas>"
             End If
             If Not Me.HomeAddress Is Nothing Then
                 If Not Me.HomeAddress.country Is Nothing Then SaveRequest &= "<c:homeCountry>" & ToXMLData(Me.HomeAddress.country) & "</c:homeCountry>"

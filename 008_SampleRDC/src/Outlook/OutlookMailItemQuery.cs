@@ -138,6 +138,7 @@ namespace SampleRDC.Outlook
                         msg.Save(tmpName);
 
                         msgStreams.Add(File.ReadAllBytes(tmpName));
+                        File.Delete(tmpName);
                     }
                 }
 
