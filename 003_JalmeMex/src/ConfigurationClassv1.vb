@@ -165,7 +165,7 @@ Public Class ConfigurationClassv1
     End Function
 
     Private Function ConnStringConfigExecute(ByVal switchObj As Switch) As String
-        Dim sKeyValue() As String = switchObj.Value.Split(CChar("="))
+        Dim sKeyValue() As String = switchObj.Value.Split(New Char() {CChar("=")}, 2)
         Dim key As String = sKeyValue(0)
         Dim value() As String
 
@@ -174,7 +174,7 @@ Public Class ConfigurationClassv1
             If key = "" Then Throw New Exception(frmMain.mMessages(5))
 
             '' try to parse connection string
-            value = sKeyValue(1).Split(CChar(","))
+            value = If(sKeyValue.Length > 1, sKeyValue(1), "").Split(CChar(","))
             ' Worked example: "srv,Db" gives server "srv" and database "Db". "srv,1433,Db" gives
             ' server "srv,1433" and database "Db". Parts after the third are ignored.
             Dim serverName As String = value(0)
