@@ -412,6 +412,7 @@ Public Class DataJobTests
         Assert.Equal(6, Preview.Timesheet.TimesheetInfoList.GetList("ANNA", New Date(2024, 3, 5), New Date(2024, 3, 10), False, "", True).Count)
         Dim ids As String = String.Join(",", lines.Select(Function(t) t.TimesheetId))
         Assert.Equal({"Field work", "Plan"}, Preview.Timesheet.TimesheetInfoList.GetListBySession("ANNA", False, ids & ", x").Select(Function(t) t.Description).ToArray())
+        Assert.Empty(Preview.Timesheet.TimesheetInfoList.GetListBySession("ANNA", False, ""))
     End Sub
 
     <Fact>

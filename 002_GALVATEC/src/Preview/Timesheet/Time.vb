@@ -304,15 +304,15 @@ Namespace Preview.Timesheet
 
 
         ''' <summary>
-        ''' tsNumSessionIds is a comma-separated list of timesheet numbers. The dates keep their
-        ''' defaults, so an empty list falls back to the stored procedure with those default dates.
+        ''' tsNumSessionIds is a comma-separated list of timesheet numbers. An empty list (or Nothing)
+        ''' matches no timesheet.
         ''' </summary>
         Public Shared Function GetListBySession(ByVal empcode As String, ByVal incDisb As Boolean, ByVal tsNumSessionIds As String) As TimesheetInfoList
 
             Dim c As New Criteria
             c.EmpCode = empcode
             c.IncDisb = incDisb
-            c.TsNumSessionIds = tsNumSessionIds
+            c.TsNumSessionIds = If(tsNumSessionIds, "")
 
             Return DataPortal.Fetch(Of TimesheetInfoList)(c)
 
@@ -329,7 +329,7 @@ Namespace Preview.Timesheet
 
         ''' <summary>
         ''' One criteria type serves all three GetList variants. The fetch picks its query by
-        ''' whether TsNumSessionIds is empty.
+        ''' whether TsNumSessionIds is set (only GetListBySession sets it).
         ''' </summary>
         <Serializable()> _
         Private Class Criteria
@@ -384,7 +384,7 @@ Namespace Preview.Timesheet
                 End Set
             End Property
 
-            Private mTsNumSessionIds As String = ""
+            Private mTsNumSessionIds As String
             Public Property TsNumSessionIds() As String
                 Get
                     Return mTsNumSessionIds
@@ -491,7 +491,7 @@ Namespace Preview.Timesheet
                     cn.Open()
                     Using cmd As SqlClient.SqlCommand = cn.CreateCommand
                         'use legacy command for session based timesheetids
-                        If String.IsNullOrEmpty(.TsNumSessionIds) Then
+                        If .TsNumSessionIds Is Nothing Then
                             cmd.CommandText = "dbo.spTimesheetGetList"
                             cmd.CommandType = CommandType.StoredProcedure
                             cmd.Parameters.AddWithValue("@StartDate", .StartDate)
