@@ -23,10 +23,10 @@ if [ -f stubs/SqlServer/bin/Debug/SqlServer.exe ]; then
   mono stubs/SqlServer/bin/Debug/SqlServer.exe "$SQLSERVER_PORT" "$work/sql" > "$work/sql.log" 2>&1 &
   for i in $(seq 50); do (echo > /dev/tcp/127.0.0.1/$SQLSERVER_PORT) 2>/dev/null && break; sleep 0.2; done
 fi
-if [ -n "${SQLSERVER_PORT:-}" ] && [ -f 006_RALLEZO/src/bin/RALLEZO.dll ]; then
+if [ -n "${SQLSERVER_PORT:-}" ] && [ -f RALLEZO/src/bin/RALLEZO.dll ]; then
   # The RALLEZO site on its database RALLEZO_DB, which tests/RALLEZO.Tests installs and fills.
   export RALLEZO_PORT=$(python3 -c 'import socket; s=socket.socket(); s.bind(("127.0.0.1",0)); print(s.getsockname()[1])') RALLEZO_DB=RallezoTests
-  bash 006_RALLEZO/run-site.sh "$RALLEZO_PORT" "127.0.0.1,$SQLSERVER_PORT" "$RALLEZO_DB" > "$work/site.log" 2>&1 &
+  bash RALLEZO/run-site.sh "$RALLEZO_PORT" "127.0.0.1,$SQLSERVER_PORT" "$RALLEZO_DB" > "$work/site.log" 2>&1 &
   for i in $(seq 50); do (echo > /dev/tcp/127.0.0.1/$RALLEZO_PORT) 2>/dev/null && break; sleep 0.2; done
 fi
 

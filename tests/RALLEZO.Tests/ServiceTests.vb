@@ -6,7 +6,7 @@ Imports System.Web.Script.Serialization
 Imports Xunit
 
 ''' <summary>
-''' The database the site that run-tests.sh starts (006_RALLEZO/run-site.sh, on RALLEZO_PORT) is
+''' The database the site that run-tests.sh starts (RALLEZO/run-site.sh, on RALLEZO_PORT) is
 ''' pointed at: RALLEZO_DB on the SQL Server stand-in, installed here by DrariMex's ScriptManager
 ''' and filled with the rows these tests read.
 ''' </summary>

@@ -3,13 +3,13 @@
 # 127.0.0.1, run as any user (nginx gets its own conf, pid, logs and temp folders in a work folder).
 # The site (the .asmx files, Global.asax, web.config and bin/ that the build fills) is copied there,
 # and its LatiWeb and SynofenWeb connection strings are pointed at the server and database given.
-#   bash 006_RALLEZO/run-site.sh [http-port] [sql-server] [database] [user] [password]
-#   e.g. bash 006_RALLEZO/run-site.sh 8080 127.0.0.1,14330 LatiWeb sa secret
+#   bash RALLEZO/run-site.sh [http-port] [sql-server] [database] [user] [password]
+#   e.g. bash RALLEZO/run-site.sh 8080 127.0.0.1,14330 LatiWeb sa secret
 # Runs until stopped (Ctrl-C or a TERM signal), then stops both servers and removes the work folder.
 set -eu
 here=$(cd "$(dirname "$0")" && pwd)
 port=${1:-8080}; server=${2:-127.0.0.1,14330}; database=${3:-LatiWeb}; user=${4:-sa}; password=${5:-secret}
-[ -f "$here/src/bin/RALLEZO.dll" ] || { echo "build first: dotnet build 006_RALLEZO/src/RALLEZO.vbproj" >&2; exit 1; }
+[ -f "$here/src/bin/RALLEZO.dll" ] || { echo "build first: dotnet build RALLEZO/src/RALLEZO.vbproj" >&2; exit 1; }
 
 work=$(mktemp -d)
 site=$work/site
