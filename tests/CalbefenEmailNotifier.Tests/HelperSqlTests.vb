@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-''' <summary>010's register reminder queries, run on the SQL Server stand-in (port in SQLSERVER_PORT).</summary>
+''' <summary>The notifier's register reminder queries, run on the SQL Server stand-in (port in SQLSERVER_PORT).</summary>
 Public Class HelperSqlTests
 
     Private ReadOnly mCn As SqlConnection

@@ -8,7 +8,7 @@ Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>
-''' 010's MainForm in an AppDomain whose configuration file is the one MainForm reads beside its
+''' The notifier's MainForm in an AppDomain whose configuration file is the one MainForm reads beside its
 ''' executable: the program's default instance (My.Forms.MainForm, as My.Application starts it), driven
 ''' through its own handlers. Message boxes are closed as they open; their captions are kept.
 ''' </summary>

@@ -7,7 +7,7 @@ Imports System.Xml.Linq
 Imports Xunit
 
 ''' <summary>
-''' 010's jobs through its MainForm (see Notifier), on a database of the SQL Server stand-in and an SMTP
+''' The notifier's jobs through its MainForm (see Notifier), on a database of the SQL Server stand-in and an SMTP
 ''' server of the test's own. MainForm reads its settings from Application.ExecutablePath &amp; ".config",
 ''' so the process's executable path is set to a folder of the test's own first.
 ''' </summary>
