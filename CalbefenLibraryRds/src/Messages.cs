@@ -185,8 +185,7 @@ namespace Calbefen.Library.Rds
             var serializerObj = new XmlSerializer(typeof(RdsMessage));
             using (var reader = XmlReader.Create(new StringReader(s), CreateSafeReaderSettings()))
             {
-                var response = (RdsMessage)serializerObj.Deserialize(reader);
-                return response;
+                return (RdsMessage)serializerObj.Deserialize(reader);
             }
         }
 
@@ -304,8 +303,7 @@ namespace Calbefen.Library.Rds
             var serializer = new XmlSerializer(typeof(RdsMessage));
             using (var reader = XmlReader.Create(msDecompress, CreateSafeReaderSettings()))
             {
-                var message = (RdsMessage)serializer.Deserialize(reader);
-                return message;
+                return (RdsMessage)serializer.Deserialize(reader);
             }
         }
     }
