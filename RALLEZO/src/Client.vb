@@ -77,8 +77,7 @@ Public Class Client
       If i >= sortable.Count Then
         Exit For
       Else
-        Dim studio As GALVATEC.Preview.Client.List.ClientInfo = sortable(i)
-        pagelist.Add(studio)
+        pagelist.Add(sortable(i))
       End If
     Next
     jr("data") = pagelist
@@ -98,8 +97,7 @@ Public Class Client
 
     jr.RegisterConverter(New ClientConverter())
     jr("success") = True
-    Dim entry As ClientEntry = ClientEntry.GetClientEntry(clientId)
-    jr("data") = entry
+    jr("data") = ClientEntry.GetClientEntry(clientId)
 
     jr.Write()
 

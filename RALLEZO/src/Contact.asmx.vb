@@ -79,8 +79,7 @@ Public Class Contact
     ' the last page can be short and a start past the end gives an empty page.
     For y = start To (start + limit) - 1
       If y >= sl.Count Then Exit For
-      Dim ci As GALVATEC.Preview.Contact.List.ContactInfo = sl(y)
-      l.Add(ci)
+      l.Add(sl(y))
     Next
 
     writer("data") = l
@@ -101,9 +100,7 @@ Public Class Contact
     writer("success") = True
 
     ' A non-numeric contactId throws here.
-    Dim c As GALVATEC.Preview.Contact.ContactEntry = GALVATEC.Preview.Contact.ContactEntry.GetContactEntry(CInt(contactId))
-
-    writer("data") = c
+    writer("data") = GALVATEC.Preview.Contact.ContactEntry.GetContactEntry(CInt(contactId))
     writer.Write()
 
   End Sub

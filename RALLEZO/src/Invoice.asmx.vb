@@ -79,8 +79,7 @@ Public Class Invoice
     ' start past the end gives an empty page.
     For y = start To (start + limit) - 1
       If y >= sl.Count Then Exit For
-      Dim ci As GALVATEC.Preview.Invoice.List.InvoiceInfo = sl(y)
-      l.Add(ci)
+      l.Add(sl(y))
     Next
 
     writer("data") = l

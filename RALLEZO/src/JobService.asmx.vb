@@ -100,8 +100,7 @@ Public Class Job
         ' of the list, so a start past the end gives an empty page.
         For i As Integer = iCurrentPage To (iCurrentPage + iPageSize - 1)
             If i >= sortedList.Count Then Exit For
-            Dim obJobInfo As JobInfo = sortedList.Item(i)
-            responseData.Add(obJobInfo)
+            responseData.Add(sortedList.Item(i))
         Next
 
         resp("data") = responseData
@@ -121,8 +120,7 @@ Public Class Job
         resp.RegisterConverter(New JobConverter)
 
         resp("success") = True
-        Dim obj As GALVATEC.Preview.Job.JobInfo = GALVATEC.Preview.Job.JobInfo.GetJobInfo(jobNo)
-        resp("data") = obj
+        resp("data") = GALVATEC.Preview.Job.JobInfo.GetJobInfo(jobNo)
         resp.Write()
 
     End Sub
@@ -195,8 +193,7 @@ Public Class Job
         Dim responseData = New List(Of JobTsInfo)
         For i As Integer = iCurrentPage To (iCurrentPage + iPageSize - 1)
             If i >= sortedList.Count Then Exit For
-            Dim obj4KeyPerson As JobTsInfo = sortedList.Item(i)
-            responseData.Add(obj4KeyPerson)
+            responseData.Add(sortedList.Item(i))
         Next
 
 
@@ -263,8 +260,7 @@ Public Class Job
         Dim responseData = New List(Of JobRegInfo)
         For i As Integer = iCurrentPage To (iCurrentPage + iPageSize - 1)
             If i >= sortedList.Count Then Exit For
-            Dim objInfo As JobRegInfo = sortedList.Item(i)
-            responseData.Add(objInfo)
+            responseData.Add(sortedList.Item(i))
         Next
 
 

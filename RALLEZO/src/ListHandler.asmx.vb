@@ -36,8 +36,7 @@ Public Class ListHandler
             Case "Job"
                 ' The job lookup depends on the current employee and on the JobsLimitedToAssigned
                 ' setting.
-                Dim ll As GALVATEC.Preview.Lookup.JobList = GALVATEC.Preview.Lookup.JobList.GetList(CurrentApplication.ApplicationInfo.CurrEmpCode, CurrentApplication.ApplicationInfo.JobsLimitedToAssigned)
-                resp.SetReply(ll)
+                resp.SetReply(GALVATEC.Preview.Lookup.JobList.GetList(CurrentApplication.ApplicationInfo.CurrEmpCode, CurrentApplication.ApplicationInfo.JobsLimitedToAssigned))
             Case "RegJob"
                 resp.SetReply(GALVATEC.Preview.Lookup.RegJobList.GetList(Context.Request("ClientId")))
             Case "EquipCode"
@@ -76,20 +75,16 @@ Public Class ListHandler
                 resp.SetReply(GALVATEC.Preview.Lookup.ClientTypeList.GetList(""))
 
             Case "Client"
-                Dim cl As GALVATEC.Preview.Lookup.ClientList = GALVATEC.Preview.Lookup.ClientList.GetList()
-                resp.SetReply(cl)
+                resp.SetReply(GALVATEC.Preview.Lookup.ClientList.GetList())
 
             Case "RegisterType"
-                Dim rt As GALVATEC.Preview.Lookup.RegisterTypeList = GALVATEC.Preview.Lookup.RegisterTypeList.GetList()
-                resp.SetReply(rt)
+                resp.SetReply(GALVATEC.Preview.Lookup.RegisterTypeList.GetList())
 
             Case "EntryBy"
-                Dim el As GALVATEC.Preview.Lookup.EmpList = GALVATEC.Preview.Lookup.EmpList.GetList()
-                resp.SetReply(el)
+                resp.SetReply(GALVATEC.Preview.Lookup.EmpList.GetList())
 
             Case "RegStatus"
-                Dim cl As GALVATEC.Preview.Lookup.DiaryStatusList = GALVATEC.Preview.Lookup.DiaryStatusList.GetList()
-                resp.SetReply(cl)
+                resp.SetReply(GALVATEC.Preview.Lookup.DiaryStatusList.GetList())
 
             Case "FieldAttributes"
                 resp.SetReply(GALVATEC.Preview.Global.FieldAttributeList.GetList())
