@@ -35,7 +35,7 @@ Public Class Job
 
         ' "start" is a row offset, not a page number. A missing limit or start converts to 0.
         Dim iPageSize As Integer = Context.Request("limit")
-        Dim iCurrentPage As Integer = Context.Request("start")
+        Dim iStartRow As Integer = Context.Request("start")
         Dim sortFld As String = Context.Request("sort")
         Dim sortOrder As String = Context.Request("dir")
 
@@ -98,7 +98,7 @@ Public Class Job
         Dim responseData = New List(Of JobInfo)
         ' For example, start 40 and limit 20 take rows 40 to 59. The exit stops early at the end
         ' of the list, so a start past the end gives an empty page.
-        For i As Integer = iCurrentPage To (iCurrentPage + iPageSize - 1)
+        For i As Integer = iStartRow To (iStartRow + iPageSize - 1)
             If i >= sortedList.Count Then Exit For
             responseData.Add(sortedList.Item(i))
         Next
@@ -136,7 +136,7 @@ Public Class Job
         Dim sortedList As New SortedBindingList(Of JobTsInfo)(obj)
 
         Dim iPageSize As Integer = Context.Request("limit")
-        Dim iCurrentPage As Integer = Context.Request("start")
+        Dim iStartRow As Integer = Context.Request("start")
         Dim sortFld As String = Context.Request("sort")
         Dim sortOrder As String = Context.Request("dir")
 
@@ -191,7 +191,7 @@ Public Class Job
         sortedList.ApplySort(sortProp, lsd)
 
         Dim responseData = New List(Of JobTsInfo)
-        For i As Integer = iCurrentPage To (iCurrentPage + iPageSize - 1)
+        For i As Integer = iStartRow To (iStartRow + iPageSize - 1)
             If i >= sortedList.Count Then Exit For
             responseData.Add(sortedList.Item(i))
         Next
@@ -219,7 +219,7 @@ Public Class Job
         Dim sortedList As New SortedBindingList(Of JobRegInfo)(obj)
 
         Dim iPageSize As Integer = Context.Request("limit")
-        Dim iCurrentPage As Integer = Context.Request("start")
+        Dim iStartRow As Integer = Context.Request("start")
         Dim sortFld As String = Context.Request("sort")
         Dim sortOrder As String = Context.Request("dir")
 
@@ -258,7 +258,7 @@ Public Class Job
         sortedList.ApplySort(sortProp, lsd)
 
         Dim responseData = New List(Of JobRegInfo)
-        For i As Integer = iCurrentPage To (iCurrentPage + iPageSize - 1)
+        For i As Integer = iStartRow To (iStartRow + iPageSize - 1)
             If i >= sortedList.Count Then Exit For
             responseData.Add(sortedList.Item(i))
         Next
