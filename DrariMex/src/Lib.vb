@@ -24,7 +24,7 @@ Public NotInheritable Class [Lib]
             ' GO is a batch separator, not T-SQL, so the script is cut at every line that holds
             ' GO alone (maybe followed by a -- comment) and each piece is sent as its own batch.
             ' Multiline makes ^ and $ match at the start and end of each line.
-            Dim pats() As String = Regex.Split(sql, "^GO[ \t]*(?:--.*)?\r?$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
+            Dim batches() As String = Regex.Split(sql, "^GO[ \t]*(?:--.*)?\r?$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
             Dim trans As SqlTransaction = Nothing
 
             If useTransaction Then
@@ -35,7 +35,7 @@ Public NotInheritable Class [Lib]
                   cm.Connection = cn
                   If useTransaction Then cm.Transaction = trans
 
-                  For Each s As String In pats
+                  For Each s As String In batches
                         ' Empty pieces are skipped, e.g. the one before a GO on the first line.
                         If s.Length > 0 Then
                               cm.CommandText = s
