@@ -957,7 +957,7 @@ Public Class MainForm
 
     Private Function checkAndSend(ByVal empcode As String, ByVal msg As String, ByVal whichTimer As String) As Boolean
         Dim sentEmail As Boolean = False
-        Dim tmpError As String = ""
+        Dim subj As String = ""
 
         If GetEmpEmail(empcode) <> "" Then
             Dim toEmail As String = GetEmpEmail(empcode)
@@ -965,9 +965,9 @@ Public Class MainForm
             Dim SB As StringBuilder = New StringBuilder
 
             If whichTimer = "Notify" Then
-                tmpError = nSetup.NotifySubj
+                subj = nSetup.NotifySubj
             Else
-                tmpError = "Scheduled Jobs/Tasks"
+                subj = "Scheduled Jobs/Tasks"
             End If
 
             If Helper.IsEmailValid(toEmail) = False Then
@@ -978,15 +978,15 @@ Public Class MainForm
 
             ElseIf nSetup.UseLocalSmtp Then
                 mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Sending a " & whichTimer & " e-mail message to " & empcode & "(" & toEmail & ") using the local SMTP host ")
-                sendLocalSMTPEmail_2(toEmail, sendFrom, tmpError, msg)
+                sendLocalSMTPEmail_2(toEmail, sendFrom, subj, msg)
                 sentEmail = True
 
             Else
                 mLogMessage.AppendLine(Now.ToString("yyyy.MM.dd hh:mm tt: ") & "Sending a " & whichTimer & " e-mail message to " & empcode & "(" & toEmail & ") using defined SMTP settings")
                 If nSetup.IsExchange Then
-                    sendEmailEws(GetEmpEmail(empcode), DecryptString(nSetup.sender), tmpError, msg)
+                    sendEmailEws(GetEmpEmail(empcode), DecryptString(nSetup.sender), subj, msg)
                 Else
-                    sendEmail_2(GetEmpEmail(empcode), DecryptString(nSetup.sender), tmpError, msg)
+                    sendEmail_2(GetEmpEmail(empcode), DecryptString(nSetup.sender), subj, msg)
                 End If
                 sentEmail = True
             End If
@@ -1746,32 +1746,32 @@ Public Class MainForm
                     cmd.CommandText = Helper.getSchedInfoSQL(EmpCode, dateNow, schedLastSentTimeStr, schedSendFull)
                     cmd.CommandType = CommandType.Text
                     Dim qTaskCode As String = ""
+                    Dim qSiteAddress As String = ""
                     Dim qWorkDetails As String = ""
-                    Dim sAdd As String = ""
 
                     Using dr As IDataReader = cmd.ExecuteReader
                         While dr.Read
                             dtNewRow = Result.NewRow
-                            sAdd = ""
                             qWorkDetails = ""
+                            qSiteAddress = ""
                             If Not IsDBNull(dr.GetValue(6)) Then
-                                qWorkDetails = dr.GetValue(6) & " "
+                                qSiteAddress = dr.GetValue(6) & " "
                             End If
                             If Not IsDBNull(dr.GetValue(7)) Then
-                                qWorkDetails &= "Lot " & dr.GetValue(7) & " "
+                                qSiteAddress &= "Lot " & dr.GetValue(7) & " "
                             End If
                             If Not IsDBNull(dr.GetValue(8)) Then
-                                qWorkDetails &= dr.GetValue(8) & " "
+                                qSiteAddress &= dr.GetValue(8) & " "
                             End If
                             If Not IsDBNull(dr.GetValue(9)) Then
-                                qWorkDetails &= dr.GetValue(9)
+                                qSiteAddress &= dr.GetValue(9)
                             End If
 
                             If Not IsDBNull(dr.GetValue(5)) Then
-                                sAdd &= dr.GetValue(5)
+                                qWorkDetails &= dr.GetValue(5)
                             End If
                             If Not IsDBNull(dr.GetValue(12)) Then
-                                sAdd &= " - " & dr.GetValue(12)
+                                qWorkDetails &= " - " & dr.GetValue(12)
                             End If
 
 
@@ -1805,10 +1805,10 @@ Public Class MainForm
                                 dtNewRow.Item("TaskCode") = dr.GetValue(11)
                             End If
 
-                            If sAdd = "" Then
+                            If qWorkDetails = "" Then
                                 dtNewRow.Item("WorkDetails") = "&nbsp;"
                             Else
-                                dtNewRow.Item("WorkDetails") = sAdd
+                                dtNewRow.Item("WorkDetails") = qWorkDetails
                             End If
 
                             If IsDBNull(dr.GetValue(10)) Then
@@ -1835,7 +1835,7 @@ Public Class MainForm
                                 dtNewRow.Item("Notes") = dr.GetValue(3)
                             End If
 
-                            dtNewRow.Item("SiteAddress") = qWorkDetails
+                            dtNewRow.Item("SiteAddress") = qSiteAddress
 
                             Result.Rows.Add(dtNewRow)
                         End While
@@ -1940,11 +1940,11 @@ Public Class MainForm
     Private Sub EncryptConString()
         Dim ds As New DataSet
         Dim bytesToEncode As Byte()
-        Dim enstr1 As String
+        Dim encodedString As String
         ds.ReadXml(Application.ExecutablePath & ".config")
         bytesToEncode = System.Text.Encoding.ASCII.GetBytes(ds.Tables(1).Rows(0).Item(1))
-        enstr1 = Convert.ToBase64String(bytesToEncode)
-        ds.Tables(1).Rows(0).Item(1) = enstr1
+        encodedString = Convert.ToBase64String(bytesToEncode)
+        ds.Tables(1).Rows(0).Item(1) = encodedString
         ds.WriteXml(Application.ExecutablePath & ".config")
     End Sub
 
@@ -1978,14 +1978,14 @@ Public Class MainForm
         Dim ret As Boolean = False
         Dim ds As New DataSet
         ds.ReadXml(Application.ExecutablePath & ".config")
-        Dim sxec As String = CStr(ds.Tables(1).Rows(0).Item(1))
+        Dim strConn As String = CStr(ds.Tables(1).Rows(0).Item(1))
 
         Dim sub1 As String = ""
-        For inti = 0 To sxec.Length - 1
-            If sxec.Chars(inti) = ";" Then
+        For inti = 0 To strConn.Length - 1
+            If strConn.Chars(inti) = ";" Then
                 Exit For
             Else
-                sub1 = sub1 & sxec.Chars(inti)
+                sub1 = sub1 & strConn.Chars(inti)
             End If
         Next
         If sub1 = "Data Source" Then
@@ -2129,7 +2129,7 @@ Public Class MainForm
         getSmtpSetup(String.Empty)
 
         Try
-            Dim deledScripts As New List(Of Object)
+            Dim sentSeqNos As New List(Of Object)
 
             Using con As IDbConnection = Helper.getConDB(getcon)
                 con.Open()
@@ -2141,7 +2141,7 @@ Public Class MainForm
 
                             Application.DoEvents()
                             If (sendEmail(dr(1), dr(2), dr(3).ToString.Replace(vbCrLf, "<br>"))) Then
-                                deledScripts.Add(dr(0))
+                                sentSeqNos.Add(dr(0))
                             End If
                             Application.DoEvents()
 
@@ -2150,7 +2150,7 @@ Public Class MainForm
                 End Using
                 '' We have to remove sent emails from the queue out of the previous loop
                 '' because we have a datareader open in that scope.
-                For Each seqno In deledScripts
+                For Each seqno In sentSeqNos
                     Using delcmd As IDbCommand = New SqlClient.SqlCommand("DELETE FROM tblEmailItem WHERE SeqNo = @SeqNo", con)
                         delcmd.Parameters.Add(New SqlClient.SqlParameter("@SeqNo", seqno))
                         delcmd.ExecuteNonQuery()
