@@ -926,7 +926,7 @@ Public Class MainForm
                     methID = 0
                 End If
 
-                If isNotified(CStr(dtinf.Rows(intCount).Item(0).ToString)) = False Then 'check if employee code has notification sent
+                If isNotified(dtinf.Rows(intCount).Item(0).ToString) = False Then 'check if employee code has notification sent
                     empRegList = getRegisterList(whichTimer, methID, dtinf.Rows(intCount).Item(0).ToString)
                     empGrpList = getGroupRegisterList(whichTimer, methID, dtinf.Rows(intCount).Item(0).ToString)
                     empRegList.Merge(empGrpList)
@@ -1960,10 +1960,8 @@ Public Class MainForm
 
     Public Function DecryptString(ByVal str As String) As String
         Dim b As Byte()
-        Dim returnString As String = ""
         b = Convert.FromBase64String(str)
-        returnString = System.Text.Encoding.ASCII.GetString(b)
-        Return returnString
+        Return System.Text.Encoding.ASCII.GetString(b)
     End Function
 
     Public Function getcon() As String
@@ -1995,12 +1993,9 @@ Public Class MainForm
     End Function
 
     Private Function DetailsFormater(ByVal str As String) As String
-        Dim sa As String
-        sa = ""
         Dim newsa As String = str.Replace(Environment.NewLine, "<br>")
 
-        sa &= newsa
-        Return sa.Replace(ControlChars.Tab, " &nbsp; &nbsp; &nbsp; &nbsp; ")
+        Return newsa.Replace(ControlChars.Tab, " &nbsp; &nbsp; &nbsp; &nbsp; ")
 
     End Function
 
