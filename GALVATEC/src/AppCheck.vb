@@ -29,20 +29,20 @@ Public NotInheritable Class AppCheck
             ' the Try, so the method returns False.
             Dim ver As Integer = ConfigurationManager.AppSettings("ExchangeVersion")
 
-            Dim exchGod As New Calbefen.Library.ExchangeServices.ExchangeFactory()
-            exchGod.User = ConfigurationManager.ConnectionStrings("ExchangeUserName").ConnectionString
-            exchGod.Password = ConfigurationManager.ConnectionStrings("ExchangePassword").ConnectionString
-            exchGod.ExchangeFolderURI = ConfigurationManager.ConnectionStrings("ExchangeFolderURI").ConnectionString
+            Dim exchFactory As New Calbefen.Library.ExchangeServices.ExchangeFactory()
+            exchFactory.User = ConfigurationManager.ConnectionStrings("ExchangeUserName").ConnectionString
+            exchFactory.Password = ConfigurationManager.ConnectionStrings("ExchangePassword").ConnectionString
+            exchFactory.ExchangeFolderURI = ConfigurationManager.ConnectionStrings("ExchangeFolderURI").ConnectionString
 
             ' Any version up to 2003 selects 2003 mode, and anything above 2003 selects 2007 mode.
             If ver <= 2003 Then
-                exchGod.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2003
+                exchFactory.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2003
             ElseIf ver > 2003 Then
-                exchGod.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2007
+                exchFactory.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2007
             End If
-            exchGod.Initialize()
+            exchFactory.Initialize()
             ' Any failure in setup or Initialize is reported as False, never thrown.
-            canConnect = exchGod.IsAuthenticated
+            canConnect = exchFactory.IsAuthenticated
         Catch ex As Exception
             canConnect = False
         End Try
