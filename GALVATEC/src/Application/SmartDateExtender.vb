@@ -6,16 +6,13 @@ Module SmartDateExtender
         ' Only hour and minute are kept on the fixed base date; seconds and the original date are
         ' dropped. For example, 14:37:52 becomes 02:37 PM.
         Dim t As New Date(1899, 12, 30, sd.Date.Hour, sd.Date.Minute, 0)
-        Dim format As String = "hh:mm tt"
-        Dim retSD As New SmartDate(t) With {.FormatString = format}
-        Return retSD
+        Return New SmartDate(t) With {.FormatString = "hh:mm tt"}
     End Function
 
     Public Function SmartDateTimeFormatter(ByVal value As SmartDate, ByVal fmt As String) As SmartDate
         Dim sd As New SmartDate(value.Text)
         Dim t As New Date(1899, 12, 30, sd.Date.Hour, sd.Date.Minute, 0)
-        Dim retSD As New SmartDate(t) With {.FormatString = fmt}
-        Return retSD
+        Return New SmartDate(t) With {.FormatString = fmt}
 
     End Function
 
@@ -69,9 +66,7 @@ Module SmartDateExtender
     Public Function SmartDateTimeNullValue() As SmartDate
         ' Date(1, 1, 1) is Date.MinValue, which a default SmartDate treats as empty.
         Dim t As New Date(1, 1, 1, 0, 0, 0)
-        Dim format As String = "hh:mm"
-        Dim retSD As New SmartDate(t) With {.FormatString = format}
-        Return retSD
+        Return New SmartDate(t) With {.FormatString = "hh:mm"}
     End Function
 End Module
 End Namespace

@@ -459,7 +459,6 @@ Namespace Timesheet
         Private Sub DataPortal_Fetch(ByVal criteria As Criteria)
             'Load Timesheet properties
 
-            Dim cr As Criteria = criteria
             Using ctx As SqlConnection = New SqlConnection(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
                 ctx.Open()
 
@@ -467,7 +466,7 @@ Namespace Timesheet
                     cmd.Connection = ctx
                     cmd.CommandType = CommandType.StoredProcedure
                     cmd.CommandText = "spTimeSheet"
-                    cmd.Parameters.AddWithValue("@tsID", cr.Id)
+                    cmd.Parameters.AddWithValue("@tsID", criteria.Id)
 
                     Using dr As New Data.SafeDataReader(cmd.ExecuteReader)
                         While dr.Read

@@ -171,7 +171,7 @@ Namespace Timesheet
         ''' <param name="l">The list to be wrapped.</param>
         Private Sub New(ByVal l As TimesheetList)
 
-            MyBase.New(CType(l, System.Collections.Generic.IList(Of TimesheetInfo)))
+            MyBase.New(l)
 
         End Sub
 
