@@ -48,8 +48,7 @@ Public Class ExchangeConfig
         Dim cCode As String
         Dim cBldr As SqlConnectionStringBuilder
 
-        Dim cfgValue As String = ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString
-        cBldr = New SqlConnectionStringBuilder(cfgValue)
+        cBldr = New SqlConnectionStringBuilder(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
         ' A data source of YOURSQLSERVER, in any case, leaves SqlServer as Nothing. The same rule
         ' applies to the other literal comparisons below.
         If Not String.Equals(cBldr.DataSource, "YOURSQLSERVER", StringComparison.OrdinalIgnoreCase) Then
@@ -234,8 +233,7 @@ Public Class ExchangeConfig
 
         config = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
 
-        Dim cfgValue As String = config.ConnectionStrings.ConnectionStrings("LatiWeb").ConnectionString
-        Dim cBldr As New SqlConnectionStringBuilder(cfgValue)
+        Dim cBldr As New SqlConnectionStringBuilder(config.ConnectionStrings.ConnectionStrings("LatiWeb").ConnectionString)
 
         cBldr.DataSource = mSqlServer
         cBldr.InitialCatalog = mSqldb
