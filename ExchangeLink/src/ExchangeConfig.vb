@@ -45,7 +45,7 @@ Public Class ExchangeConfig
     ''' must all exist, and ExchangeFolderURI must parse as an absolute URI, or construction throws.
     ''' </summary>
     Public Sub New()
-        Dim cCode As String
+        Dim folderPath As String
         Dim cBldr As SqlConnectionStringBuilder
 
         cBldr = New SqlConnectionStringBuilder(ConfigurationManager.ConnectionStrings("LatiWeb").ConnectionString)
@@ -74,11 +74,11 @@ Public Class ExchangeConfig
         ' SSL.
         uriFolder = New Uri(ConfigurationManager.ConnectionStrings("ExchangeFolderURI").ConnectionString)
 
-        cCode = uriFolder.AbsolutePath
-        If cCode.StartsWith("/public/", StringComparison.OrdinalIgnoreCase) Then
+        folderPath = uriFolder.AbsolutePath
+        If folderPath.StartsWith("/public/", StringComparison.OrdinalIgnoreCase) Then
             ' "/public/" is 8 characters, so a path of "/public/Contacts" gives "Contacts". Any
             ' other path leaves the folder empty.
-            mEwsFolder = cCode.Substring(8)
+            mEwsFolder = folderPath.Substring(8)
             If String.Equals(mEwsFolder, "YOURCALBEFENXCHGPUBLICFOLDERNAME", StringComparison.OrdinalIgnoreCase) Then
                 mEwsFolder = ""
             End If
