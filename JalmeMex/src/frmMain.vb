@@ -169,17 +169,17 @@ Public Class frmMain
     ''' Builds the three arguments RunConfig takes, in this order: config file, connection entry,
     ''' encrypt switch. The third is empty when not encrypting.
     ''' </summary>
-    Private Sub ConfigurationProcess(ByVal isIncrypt As Boolean)
-        Dim isEncrypt As String = ""
-        If isIncrypt = True Then
-            isEncrypt = "/encrypt"
+    Private Sub ConfigurationProcess(ByVal isEncrypt As Boolean)
+        Dim encryptSwitch As String = ""
+        If isEncrypt = True Then
+            encryptSwitch = "/encrypt"
         End If
 
         Dim cc As New ConfigurationClassv1
         Dim config(2) As String
         config(0) = mConfigFile
         config(1) = mDb
-        config(2) = isEncrypt
+        config(2) = encryptSwitch
         cc.RunConfig(config)
     End Sub
 
