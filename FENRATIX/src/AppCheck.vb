@@ -27,13 +27,13 @@ Public NotInheritable Class AppCheck
     Public Shared Function CanConnectEws(ByVal config As ExchangeConfig) As Boolean
         Dim canConnect As Boolean = False
         Try
-            Dim exchGod As New Calbefen.Library.ExchangeServices.ExchangeFactory()
-            exchGod.User = config.Username
-            exchGod.Password = config.Password
-            exchGod.ExchangeFolderURI = config.EwsUrl
-            exchGod.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2007
-            exchGod.Initialize()
-            canConnect = exchGod.IsAuthenticated
+            Dim factory As New Calbefen.Library.ExchangeServices.ExchangeFactory()
+            factory.User = config.Username
+            factory.Password = config.Password
+            factory.ExchangeFolderURI = config.EwsUrl
+            factory.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2007
+            factory.Initialize()
+            canConnect = factory.IsAuthenticated
         Catch ex As Exception
             canConnect = False
         End Try
