@@ -142,79 +142,79 @@ Public NotInheritable Class MailManager
                     ' when there is data, so dbo.spExchangeInsertMsgItem needs defaults for them
                     ' or ExecuteNonQuery fails. Categories are joined with commas. For example,
                     ' {"Red","Blue"} gives "Red,Blue".
-                    If CType(m, Exchange2007WebServices.ItemType).Categories IsNot Nothing AndAlso CType(m, Exchange2007WebServices.ItemType).Categories.Length > 0 Then
+                    If m.Categories IsNot Nothing AndAlso m.Categories.Length > 0 Then
                         Dim t = ""
-                        For i = 0 To CType(m, Exchange2007WebServices.ItemType).Categories.Length - 1
-                            t += CType(m, Exchange2007WebServices.ItemType).Categories(i) & ","
+                        For i = 0 To m.Categories.Length - 1
+                            t += m.Categories(i) & ","
                         Next
                         If t.EndsWith(",") Then
                             t = t.Substring(0, t.Length - 1)
                         End If
                         .AddWithValue("@Categories", t)
                     End If
-                    .AddWithValue("@DateTimeCreated", ToDate(CType(m, Exchange2007WebServices.ItemType).DateTimeCreatedSpecified, CType(m, Exchange2007WebServices.ItemType).DateTimeCreated))
-                    .AddWithValue("@DateTimeCreatedSpecified", CType(m, Exchange2007WebServices.ItemType).DateTimeCreatedSpecified)
-                    .AddWithValue("@DateReceived", ToDate(CType(m, Exchange2007WebServices.ItemType).DateTimeReceivedSpecified, CType(m, Exchange2007WebServices.ItemType).DateTimeReceived))
-                    .AddWithValue("@DateReceivedSpecified", CType(m, Exchange2007WebServices.ItemType).DateTimeReceivedSpecified)
+                    .AddWithValue("@DateTimeCreated", ToDate(m.DateTimeCreatedSpecified, m.DateTimeCreated))
+                    .AddWithValue("@DateTimeCreatedSpecified", m.DateTimeCreatedSpecified)
+                    .AddWithValue("@DateReceived", ToDate(m.DateTimeReceivedSpecified, m.DateTimeReceived))
+                    .AddWithValue("@DateReceivedSpecified", m.DateTimeReceivedSpecified)
 
-                    .AddWithValue("@DateTimeSent", ToDate(CType(m, Exchange2007WebServices.ItemType).DateTimeSentSpecified, CType(m, Exchange2007WebServices.ItemType).DateTimeSent))
-                    .AddWithValue("@DateTimeSentSpecified", CType(m, Exchange2007WebServices.ItemType).DateTimeSentSpecified)
+                    .AddWithValue("@DateTimeSent", ToDate(m.DateTimeSentSpecified, m.DateTimeSent))
+                    .AddWithValue("@DateTimeSentSpecified", m.DateTimeSentSpecified)
 
-                    .AddWithValue("@DisplayCC", CType(m, Exchange2007WebServices.ItemType).DisplayCc)
-                    .AddWithValue("@DisplayTo", CType(m, Exchange2007WebServices.ItemType).DisplayTo)
+                    .AddWithValue("@DisplayCC", m.DisplayCc)
+                    .AddWithValue("@DisplayTo", m.DisplayTo)
 
 
-                    If CType(m, Exchange2007WebServices.ItemType).EffectiveRights IsNot Nothing Then
-                        .AddWithValue("@erCreateAssociated", CType(m, Exchange2007WebServices.ItemType).EffectiveRights.CreateAssociated)
-                        .AddWithValue("@erCreateContents", CType(m, Exchange2007WebServices.ItemType).EffectiveRights.CreateContents)
-                        .AddWithValue("@erCreateHierarchy", CType(m, Exchange2007WebServices.ItemType).EffectiveRights.CreateHierarchy)
-                        .AddWithValue("@erDelete", CType(m, Exchange2007WebServices.ItemType).EffectiveRights.Delete)
-                        .AddWithValue("@erModify", CType(m, Exchange2007WebServices.ItemType).EffectiveRights.Modify)
-                        .AddWithValue("@erRead", CType(m, Exchange2007WebServices.ItemType).EffectiveRights.Read)
+                    If m.EffectiveRights IsNot Nothing Then
+                        .AddWithValue("@erCreateAssociated", m.EffectiveRights.CreateAssociated)
+                        .AddWithValue("@erCreateContents", m.EffectiveRights.CreateContents)
+                        .AddWithValue("@erCreateHierarchy", m.EffectiveRights.CreateHierarchy)
+                        .AddWithValue("@erDelete", m.EffectiveRights.Delete)
+                        .AddWithValue("@erModify", m.EffectiveRights.Modify)
+                        .AddWithValue("@erRead", m.EffectiveRights.Read)
                     End If
 
-                    .AddWithValue("@HasAttachments", CType(m, Exchange2007WebServices.ItemType).HasAttachments)
-                    .AddWithValue("@HasAttachmentsSpecified", CType(m, Exchange2007WebServices.ItemType).HasAttachmentsSpecified)
-                    .AddWithValue("@Importance", ToStringType(CType(m, Exchange2007WebServices.ItemType).Importance))
-                    .AddWithValue("@ImportanceSpecified", CType(m, Exchange2007WebServices.ItemType).ImportanceSpecified)
-                    .AddWithValue("@InReplyTo", CType(m, Exchange2007WebServices.ItemType).InReplyTo)
-                    .AddWithValue("@IsDraft", CType(m, Exchange2007WebServices.ItemType).IsDraft)
-                    .AddWithValue("@IsDraftSpecified", CType(m, Exchange2007WebServices.ItemType).IsDraftSpecified)
-                    .AddWithValue("@IsFromMe", CType(m, Exchange2007WebServices.ItemType).IsFromMe)
-                    .AddWithValue("@IsFromMeSpecified", CType(m, Exchange2007WebServices.ItemType).IsFromMeSpecified)
-                    .AddWithValue("@IsResend", CType(m, Exchange2007WebServices.ItemType).IsResend)
-                    .AddWithValue("@IsResendSpecified", CType(m, Exchange2007WebServices.ItemType).IsResendSpecified)
-                    .AddWithValue("@IsSubmitted", CType(m, Exchange2007WebServices.ItemType).IsSubmitted)
-                    .AddWithValue("@IsSubmittedSpecified", CType(m, Exchange2007WebServices.ItemType).IsSubmittedSpecified)
-                    .AddWithValue("@IsUnmodified", CType(m, Exchange2007WebServices.ItemType).IsUnmodified)
-                    .AddWithValue("@IsUnmodifiedSpecified", CType(m, Exchange2007WebServices.ItemType).IsUnmodifiedSpecified)
+                    .AddWithValue("@HasAttachments", m.HasAttachments)
+                    .AddWithValue("@HasAttachmentsSpecified", m.HasAttachmentsSpecified)
+                    .AddWithValue("@Importance", ToStringType(m.Importance))
+                    .AddWithValue("@ImportanceSpecified", m.ImportanceSpecified)
+                    .AddWithValue("@InReplyTo", m.InReplyTo)
+                    .AddWithValue("@IsDraft", m.IsDraft)
+                    .AddWithValue("@IsDraftSpecified", m.IsDraftSpecified)
+                    .AddWithValue("@IsFromMe", m.IsFromMe)
+                    .AddWithValue("@IsFromMeSpecified", m.IsFromMeSpecified)
+                    .AddWithValue("@IsResend", m.IsResend)
+                    .AddWithValue("@IsResendSpecified", m.IsResendSpecified)
+                    .AddWithValue("@IsSubmitted", m.IsSubmitted)
+                    .AddWithValue("@IsSubmittedSpecified", m.IsSubmittedSpecified)
+                    .AddWithValue("@IsUnmodified", m.IsUnmodified)
+                    .AddWithValue("@IsUnmodifiedSpecified", m.IsUnmodifiedSpecified)
 
-                    .AddWithValue("@ItemClass", CType(m, Exchange2007WebServices.ItemType).ItemClass)
+                    .AddWithValue("@ItemClass", m.ItemClass)
                     ' ItemId here and ParentFolderId below must be present. A message without them
                     ' throws NullReferenceException before anything is written.
-                    .AddWithValue("@ItemId", CType(m, Exchange2007WebServices.ItemType).ItemId.Id)
-                    .AddWithValue("@ItemCkey", CType(m, Exchange2007WebServices.ItemType).ItemId.ChangeKey)
+                    .AddWithValue("@ItemId", m.ItemId.Id)
+                    .AddWithValue("@ItemCkey", m.ItemId.ChangeKey)
 
-                    .AddWithValue("@LastModifiedName", CType(m, Exchange2007WebServices.ItemType).LastModifiedName)
+                    .AddWithValue("@LastModifiedName", m.LastModifiedName)
 
-                    .AddWithValue("@LastModifiedTime", ToDate(CType(m, Exchange2007WebServices.ItemType).LastModifiedTimeSpecified, CType(m, Exchange2007WebServices.ItemType).LastModifiedTime))
-                    .AddWithValue("@LastModifiedTimeSpecified", CType(m, Exchange2007WebServices.ItemType).LastModifiedTimeSpecified)
-                    .AddWithValue("@ParentFolderName", MailboxManager.GetInstance.ToFolderPath(empCode, CType(m, Exchange2007WebServices.ItemType).ParentFolderId.Id, CType(m, Exchange2007WebServices.ItemType).ParentFolderId.ChangeKey))
-                    .AddWithValue("@ParentFolderId", CType(m, Exchange2007WebServices.ItemType).ParentFolderId.Id)
-                    .AddWithValue("@ParentFolderCkey", CType(m, Exchange2007WebServices.ItemType).ParentFolderId.ChangeKey)
+                    .AddWithValue("@LastModifiedTime", ToDate(m.LastModifiedTimeSpecified, m.LastModifiedTime))
+                    .AddWithValue("@LastModifiedTimeSpecified", m.LastModifiedTimeSpecified)
+                    .AddWithValue("@ParentFolderName", MailboxManager.GetInstance.ToFolderPath(empCode, m.ParentFolderId.Id, m.ParentFolderId.ChangeKey))
+                    .AddWithValue("@ParentFolderId", m.ParentFolderId.Id)
+                    .AddWithValue("@ParentFolderCkey", m.ParentFolderId.ChangeKey)
 
-                    .AddWithValue("@ReminderDueBy", ToDate(CType(m, Exchange2007WebServices.ItemType).ReminderDueBySpecified, CType(m, Exchange2007WebServices.ItemType).ReminderDueBy))
-                    .AddWithValue("@ReminderDueBySpecified", CType(m, Exchange2007WebServices.ItemType).ReminderDueBySpecified)
-                    .AddWithValue("@ReminderIsSet", CType(m, Exchange2007WebServices.ItemType).ReminderIsSet)
-                    .AddWithValue("@ReminderIsSetSpecified", CType(m, Exchange2007WebServices.ItemType).ReminderIsSetSpecified)
-                    .AddWithValue("@ReminderMinBeforeStart", CType(m, Exchange2007WebServices.ItemType).ReminderMinutesBeforeStart)
-                    .AddWithValue("@Sensitivity", ToStringType(CType(m, Exchange2007WebServices.ItemType).Sensitivity))
-                    .AddWithValue("@SensitivitySpecified", CType(m, Exchange2007WebServices.ItemType).SensitivitySpecified)
+                    .AddWithValue("@ReminderDueBy", ToDate(m.ReminderDueBySpecified, m.ReminderDueBy))
+                    .AddWithValue("@ReminderDueBySpecified", m.ReminderDueBySpecified)
+                    .AddWithValue("@ReminderIsSet", m.ReminderIsSet)
+                    .AddWithValue("@ReminderIsSetSpecified", m.ReminderIsSetSpecified)
+                    .AddWithValue("@ReminderMinBeforeStart", m.ReminderMinutesBeforeStart)
+                    .AddWithValue("@Sensitivity", ToStringType(m.Sensitivity))
+                    .AddWithValue("@SensitivitySpecified", m.SensitivitySpecified)
 
-                    .AddWithValue("@Size", CType(m, Exchange2007WebServices.ItemType).Size)
-                    .AddWithValue("@SizeSpecified", CType(m, Exchange2007WebServices.ItemType).SizeSpecified)
+                    .AddWithValue("@Size", m.Size)
+                    .AddWithValue("@SizeSpecified", m.SizeSpecified)
 
-                    .AddWithValue("@Subject", CType(m, Exchange2007WebServices.ItemType).Subject)
+                    .AddWithValue("@Subject", m.Subject)
 
                     .AddWithValue("@m_BccRecipients", ToSmtp(m.BccRecipients))
                     .AddWithValue("@m_CcRecipients", ToSmtp(m.CcRecipients))
@@ -244,23 +244,23 @@ Public NotInheritable Class MailManager
                     .AddWithValue("@m_SenderDisplayName", ToSmtpDisplayName(m.Sender))
                     .AddWithValue("@m_ToDisplayName", ToSmtpDisplayName(m.ToRecipients))
 
-                    If CType(m, Exchange2007WebServices.ItemType).Body IsNot Nothing AndAlso _
-                        Not String.IsNullOrEmpty(CType(m, Exchange2007WebServices.ItemType).Body.Value) Then
-                        .AddWithValue("@Body", CType(m, Exchange2007WebServices.ItemType).Body.Value)
-                        .AddWithValue("@BodyType", CType(m, Exchange2007WebServices.ItemType).Body.BodyType1.ToString)
+                    If m.Body IsNot Nothing AndAlso _
+                        Not String.IsNullOrEmpty(m.Body.Value) Then
+                        .AddWithValue("@Body", m.Body.Value)
+                        .AddWithValue("@BodyType", m.Body.BodyType1.ToString)
                     End If
 
-                    If CType(m, Exchange2007WebServices.ItemType).ExtendedProperty IsNot Nothing Then
-                        For i = 0 To CType(m, Exchange2007WebServices.ItemType).ExtendedProperty.Length - 1
+                    If m.ExtendedProperty IsNot Nothing Then
+                        For i = 0 To m.ExtendedProperty.Length - 1
                             ' Only the first extended property tagged "0xfff", compared ignoring
                             ' case, is used. Its value is decoded from Base64 and written as
                             ' upper-case hex, two digits per byte. For example, bytes 00 AB 1F
                             ' give "00AB1F". Text that is not valid Base64 throws FormatException
                             ' and the message is not stored. An empty value leaves @MapiEntryId
                             ' unset.
-                            If CType(m, Exchange2007WebServices.ItemType).ExtendedProperty(i).ExtendedFieldURI.PropertyTag.Equals("0xfff", StringComparison.OrdinalIgnoreCase) Then
+                            If m.ExtendedProperty(i).ExtendedFieldURI.PropertyTag.Equals("0xfff", StringComparison.OrdinalIgnoreCase) Then
                                 Dim hexstring As New StringBuilder
-                                Dim hex As Byte() = Convert.FromBase64String(Convert.ToString(CType(m, Exchange2007WebServices.ItemType).ExtendedProperty(i).Item))
+                                Dim hex As Byte() = Convert.FromBase64String(Convert.ToString(m.ExtendedProperty(i).Item))
                                 For j = 0 To hex.Length - 1
                                     hexstring.Append(hex(j).ToString("X2"))
                                 Next
