@@ -27,13 +27,13 @@ Public NotInheritable Class AppCheck
     Public Shared Function CanConnectEws(ByVal config As ExchangeConfig) As Boolean
         Dim canConnect As Boolean = False
         Try
-            Dim factory As New Calbefen.Library.ExchangeServices.ExchangeFactory()
-            factory.User = config.Username
-            factory.Password = config.Password
-            factory.ExchangeFolderURI = config.EwsUrl
-            factory.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2007
-            factory.Initialize()
-            canConnect = factory.IsAuthenticated
+            Dim exchFactory As New Calbefen.Library.ExchangeServices.ExchangeFactory()
+            exchFactory.User = config.Username
+            exchFactory.Password = config.Password
+            exchFactory.ExchangeFolderURI = config.EwsUrl
+            exchFactory.CommunicationType = Calbefen.Library.ExchangeServices.CommType.Exchange_2007
+            exchFactory.Initialize()
+            canConnect = exchFactory.IsAuthenticated
         Catch ex As Exception
             canConnect = False
         End Try
