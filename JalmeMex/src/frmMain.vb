@@ -170,16 +170,16 @@ Public Class frmMain
     ''' encrypt switch. The third is empty when not encrypting.
     ''' </summary>
     Private Sub ConfigurationProcess(ByVal isEncrypt As Boolean)
-        Dim encryptSwitch As String = ""
+        Dim encryptArg As String = ""
         If isEncrypt = True Then
-            encryptSwitch = "/encrypt"
+            encryptArg = "/encrypt"
         End If
 
         Dim cc As New ConfigurationClassv1
         Dim config(2) As String
         config(0) = mConfigFile
         config(1) = mDb
-        config(2) = encryptSwitch
+        config(2) = encryptArg
         cc.RunConfig(config)
     End Sub
 
