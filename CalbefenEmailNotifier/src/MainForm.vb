@@ -164,10 +164,10 @@ Public Class MainForm
         End If
     End Sub
 
-    Private Sub ConfigurationProcess(ByVal isIncrypt As Boolean)
+    Private Sub ConfigurationProcess(ByVal isEncrypt As Boolean)
         Dim config As ConfigurationClassv1
         Dim encryptArg As String = ""
-        If isIncrypt Then
+        If isEncrypt Then
             encryptArg = "/encrypt"
         End If
         config = New ConfigurationClassv1
